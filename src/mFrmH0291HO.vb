@@ -522,6 +522,53 @@ Public Class mFrmH0291HO
 
     End Sub
     ''' <summary>
+    ''' Fキー処理。intI is the slot of the pressed key, 1 to 24 (13 to 24 with Shift).
+    ''' </summary>
+    Private Sub CntFP_cntFkey_Down(ByVal intI As Integer)
+        Select Case intI
+            Case C_終了
+                Me.Close()
+            Case C_中止
+                sub画面初期化()
+            Case C_商品読込
+                MateMessageBox.Show(AddressOf ReadSyohnCsv)
+                SyohnResultPanel.OkCount = H1280MTA.ModH1280MTA_Main.gintOK_Co
+                SyohnResultPanel.NgCount = H1280MTA.ModH1280MTA_Main.gintNG_Co
+                SwitchPrintButton()
+                Fkey(3) = True
+                Fkey(10) = H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co > 0
+                subFkey_Function()
+            Case C_発配読込
+                MateMessageBox.Show(AddressOf ReadHacyuCsv)
+                MateMessageBox.Show(AddressOf ReadHaibnCsv)
+                HacyuResultPanel.OkCount = H0291MT.ModH0291MT_Main.gintOK_Co
+                HacyuResultPanel.NgCount = H0291MT.ModH0291MT_Main.gintNG_Co
+                HaibnResultPanel.OkCount = gintOK_Co
+                HaibnResultPanel.NgCount = gintNG_Co
+                SwitchPrintButton()
+                Fkey(3) = True
+                Fkey(12) = H0291MT.ModH0291MT_Main.gstrCSV_File_Co + gstrCSV_File_Co > 0
+                subFkey_Function()
+            Case C_担当, C_検索
+                subHome_Key_Down(0)
+            Case C_商品定義
+                If mH1280MTA.sub変更() Then
+                    mH1280MTA.subXml_画面定義_Read()
+                    sub画面初期化()
+                End If
+            Case C_発注定義
+                If mH0921MT.sub変更() Then
+                    mH0921MT.subXml_画面定義_Read()
+                    sub画面初期化()
+                End If
+            Case C_配分定義
+                If sub変更() Then
+                    subXml_画面定義_Read()
+                    sub画面初期化()
+                End If
+        End Select
+    End Sub
+    ''' <summary>
     ''' Handlers may run on a worker thread. Post queues the update on the UI thread without
     ''' blocking the caller, and updates run in posting order.
     ''' </summary>

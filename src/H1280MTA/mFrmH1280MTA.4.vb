@@ -685,8 +685,8 @@ Partial Public Class mFrmH1280MTA
                 .mintMAKER(intJ) = gudtSYOHN(intLine).mintSIIRE
             End If
             .mstrHINBAN(intJ) = gudtSYOHN(intLine).mstrHINBAN
-            ' The name is trimmed and passed to gFncバイトカット with a limit of 30.
-            .mstrNM(intJ) = gFncバイトカット(Trim(gudtSYOHN(intLine).mstrNM), 30)       '2014/06/03 (T32312)
+            ' The name is trimmed and passed to fncTrimByteSize with a limit of 30.
+            .mstrNM(intJ) = fncTrimByteSize(Trim(gudtSYOHN(intLine).mstrNM), 30)       '2014/06/03 (T32312)
             .mintKISETU(intJ) = gudtSYOHN(intLine).mintKISETU
             .mdecUKIN(intJ) = gudtSYOHN(intLine).mdecUKIN
             .mintITAK(intJ) = gudtSYOHN(intLine).mintITAK

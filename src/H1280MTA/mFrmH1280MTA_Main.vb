@@ -322,9 +322,9 @@ Partial Public Class mFrmH1280MTA
                         If gudt項目Data(13).intFlag = 0 Then '項目取込しない場合　正常データの値細分をセット
                             gobjSyohn.mbln有効(13) = True
                             .mstrCOLOR = GetSNameNm(8, .mintCOLONO).Trim()
-                            ' The name is passed through gFncバイトカット with a limit of 10, so the
+                            ' The name is passed through fncTrimByteSize with a limit of 10, so the
                             ' stored value fits the same length as an imported color.
-                            .mstrCOLOR = gFncバイトカット(.mstrCOLOR, 10)
+                            .mstrCOLOR = fncTrimByteSize(.mstrCOLOR, 10)
                         End If
                     End If
                 Case 58      'SIZENO
@@ -339,12 +339,12 @@ Partial Public Class mFrmH1280MTA
                     End If
                     If blnFlag = True Then
                         ' This is the same rule as for the color. When item 14 is not imported,
-                        ' the size name comes from master table 6 and is limited by gFncバイトカット to
+                        ' the size name comes from master table 6 and is limited by fncTrimByteSize to
                         ' 10.
                         If gudt項目Data(14).intFlag = 0 Then '項目取込しない場合　正常データの値細分をセット
                             gobjSyohn.mbln有効(14) = True
                             .mstrSSIZE = GetSNameNm(6, .mintSIZENO).Trim()
-                            .mstrSSIZE = gFncバイトカット(.mstrSSIZE, 10)
+                            .mstrSSIZE = fncTrimByteSize(.mstrSSIZE, 10)
                         End If
                     End If
                 Case 59      '季節

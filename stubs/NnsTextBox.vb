@@ -1,0 +1,11 @@
+' Stand-in for the maker's shared library NnsTextBox (not available outside the maker): members its callers use.
+Imports Oracle.DataAccess.Client
+Imports clsCommDB
+
+Namespace NnsTextBox
+
+    Public Class NnsTextBox
+        Inherits TextBox
+    End Class
+
+End Namespace

@@ -1,0 +1,16 @@
+' Stand-in for the maker's shared library clsCLASS (not available outside the maker): members its callers use.
+Imports Oracle.DataAccess.Client
+Imports clsCommDB
+
+Namespace clsCLASS
+
+    Public Class mclsCLASS
+        Public mcnnMate As OracleConnection
+        Public mobjcommDB As mclsCommDB
+        Public mintKaisya As Integer
+        Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
+            Throw New NotImplementedException("TODO")
+        End Function
+    End Class
+
+End Namespace

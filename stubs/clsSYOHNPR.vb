@@ -1,0 +1,12 @@
+' Stand-in for the maker's shared library clsSYOHNPR (not available outside the maker): members its callers use.
+Imports Oracle.DataAccess.Client
+Imports clsCommDB
+
+Namespace clsSYOHNPR
+
+    Public Class mclsSYOHNPR
+        Public mcnnMate As OracleConnection
+        Public mobjcommDB As mclsCommDB
+    End Class
+
+End Namespace

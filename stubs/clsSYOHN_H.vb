@@ -1,0 +1,12 @@
+' Stand-in for the maker's shared library clsSYOHN_H (not available outside the maker): members its callers use.
+Imports Oracle.DataAccess.Client
+Imports clsCommDB
+
+Namespace clsSYOHN_H
+
+    Public Class mclsSYOHN_H
+        Public mcnnMate As OracleConnection
+        Public mobjcommDB As mclsCommDB
+    End Class
+
+End Namespace
