@@ -4,11 +4,6 @@ Imports clsCommDB
 
 Namespace cls共通
 
-    Public Class mFrmPassWord
-        Inherits Form
-        Public mintPassWord As Integer
-    End Class
-
     Public Class mClsＪＡＮ管理
         Public mlngInJAN As Long
         Public Function fncＪＡＮ_Chk() As Boolean
