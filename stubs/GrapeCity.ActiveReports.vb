@@ -1,6 +1,5 @@
 ' Stand-in for the ActiveReports report renderer (a commercial library not available here): the
 ' members mFrmRptPrint and the three Rpt…_Out reports call. Finished in issue 6.
-Imports System.Drawing.Printing
 
 Namespace GrapeCity.ActiveReports
 

@@ -3,10 +3,6 @@
 ' The SQL passes unchanged except sysdate -> LOCALTIMESTAMP and NAME.NEXTVAL -> nextval('NAME');
 ' :NAME placeholders go to Npgsql as named parameters; ArrayBindCount runs the statement once per
 ' array element.
-Imports System.Data.Common
-Imports System.Text.RegularExpressions
-Imports Npgsql
-Imports NpgsqlTypes
 
 Namespace Oracle.DataAccess.Client
 

@@ -1,5 +1,4 @@
 ' Stand-in for the maker's shared library clsCommDB (not available outside the maker): members its callers use.
-Imports Oracle.DataAccess.Client
 
 Namespace clsCommDB
 

@@ -1,6 +1,4 @@
 ' Stand-in for the maker's shared library clsSYOHN配列 (not available outside the maker): members its callers use.
-Imports Oracle.DataAccess.Client
-Imports clsCommDB
 
 Namespace clsSYOHN配列
 
