@@ -566,6 +566,26 @@ Public Class mFrmH0291HO
                     subXml_画面定義_Read()
                     sub画面初期化()
                 End If
+            Case C_発配実行
+                ' 発注と配分はそれぞれ別に書き込む。失敗した種類はログもファイル移動もしない:
+                ' 配分は全行ロールバック済み、発注は失敗した伝票から後が書けていないため、ファイルを
+                ' 残して読み直し・再実行できるようにする(発注伝票は上書きなので二重にならない)。
+                Dim blnHACYU As Boolean = MateMessageBox.Show(AddressOf mH0921MT.Fnc実行処理)
+                Dim blnHAIBN As Boolean = MateMessageBox.Show(AddressOf Fnc実行処理)
+                If blnHACYU Then
+                    Fnc実行後処理_HACYU(ReadedHacyuFileList)
+                End If
+                If blnHAIBN Then
+                    Fnc実行後処理_HAIBN(ReadedHaibnFileList)
+                End If
+                HacyuResultPanel.SyoriCount = H0291MT.ModH0291MT_Main.gintWrite_Co
+                HacyuResultPanel.TourokuCount = H0291MT.ModH0291MT_Main.gintTouroku_Co
+                HacyuResultPanel.NgFilePath = H0291MT.ModH0291MT_Main.gstrNGFile
+                HaibnResultPanel.SyoriCount = gintWrite_Co
+                HaibnResultPanel.TourokuCount = gintTouroku_Co
+                HaibnResultPanel.NgFilePath = gstrNGFile
+                Fkey(12) = False
+                subFkey_Function()
         End Select
     End Sub
     ''' <summary>

@@ -12,9 +12,127 @@ Namespace clsHACY
         Public mudtM(0) As ClsHACY.Data_M
         Public mintM_udt_Max As Integer
         Public mudtKey As ClsHACY.Data_Key
+
+        ' 発注伝票の上書き登録
+        ' mudtKey の伝票(会社・発注日・店舗・区分・発注先・伝票番号)を HACYU_H / HACYU_M から削除し、
+        ' 見出しと明細 mudtM(1 … mintM_udt_Max) を登録し直す。一つのトランザクションで行い、
+        ' 失敗したときはロールバックしてログを出し False を返す。
         Public Function FncHACYU_Overwrite() As Boolean
-            Throw New NotImplementedException("TODO")
+            Dim trnMate As OracleTransaction = Nothing
+            Dim strSQL As String = ""
+            Dim strTable As String
+            Dim intI As Integer
+
+            ' 明細の無い伝票(読込の最初の行が999のときの空の伝票)は登録しない
+            If mintM_udt_Max < 1 Then
+                Return True
+            End If
+
+            Try
+                trnMate = mcnnMate.BeginTransaction()
+                '既存伝票の削除
+                For Each strTable In New String() {"HACYU_M", "HACYU_H"}
+                    strSQL = "DELETE FROM " & strTable & " WHERE KAISYA = :KAISYA AND SDATE = :SDATE AND TENPO = :TENPO" & _
+                             " AND KUBN = :KUBN AND SIIRE = :SIIRE AND DENP = :DENP"
+                    Using cmd As OracleCommand = FncKeyCommand(strSQL, trnMate)
+                        cmd.ExecuteNonQuery()
+                    End Using
+                Next
+
+                '見出し
+                strSQL = "INSERT INTO HACYU_H (KAISYA, SDATE, TENPO, KUBN, SIIRE, DENP, TANTO, KOSDATE, KOSTIME, TNMTNO, PGMID)" & _
+                         " VALUES (:KAISYA, :SDATE, :TENPO, :KUBN, :SIIRE, :DENP, :TANTO," & _
+                         " TO_NUMBER(TO_CHAR(sysdate, 'YYYYMMDD')), TO_NUMBER(TO_CHAR(sysdate, 'HH24MISS')), :TNMTNO, :PGMID)"
+                Using cmd As OracleCommand = FncKeyCommand(strSQL, trnMate)
+                    SubParameter(cmd, "TANTO", mlngTANTO)
+                    SubParameter(cmd, "TNMTNO", mintTNMTNO)
+                    SubParameter(cmd, "PGMID", mstrPGMID)
+                    cmd.ExecuteNonQuery()
+                End Using
+
+                '明細
+                strSQL = "INSERT INTO HACYU_M (KAISYA, SDATE, TENPO, KUBN, SIIRE, DENP, MEISAI, GYO, LINE, NDATE, NDATE1, TANTO," & _
+                         " MAKER, BUMON, JAN, TOKUBAI, HAKUBN, HAHOU, ITAK, TAXKUBN, KOSU, IRISUU, DKIN, DKINS, UKIN, UKINS," & _
+                         " MEMO1, MEMO2, HINBAN, COLONO, SIZENO, KISETU, COLOR, SSIZE," & _
+                         " TAGFLAG, LABELNO, BUMONNM, KISETUNM, HINKUBNNM, TAGKOSU, TAGTEIKA, NM)" & _
+                         " VALUES (:KAISYA, :SDATE, :TENPO, :KUBN, :SIIRE, :DENP, :MEISAI, :GYO, :LINE, :NDATE, :NDATE1, :TANTO," & _
+                         " :MAKER, :BUMON, :JAN, :TOKUBAI, :HAKUBN, :HAHOU, :ITAK, :TAXKUBN, :KOSU, :IRISUU, :DKIN, :DKINS, :UKIN, :UKINS," & _
+                         " :MEMO1, :MEMO2, :HINBAN, :COLONO, :SIZENO, :KISETU, :COLOR, :SSIZE," & _
+                         " :TAGFLAG, :LABELNO, :BUMONNM, :KISETUNM, :HINKUBNNM, :TAGKOSU, :TAGTEIKA, :NM)"
+                For intI = 1 To mintM_udt_Max
+                    With mudtM(intI)
+                        Using cmd As OracleCommand = FncKeyCommand(strSQL, trnMate)
+                            SubParameter(cmd, "MEISAI", intI)
+                            SubParameter(cmd, "GYO", .intGYO)
+                            SubParameter(cmd, "LINE", .intLine)
+                            SubParameter(cmd, "NDATE", .intNDATE)
+                            SubParameter(cmd, "NDATE1", .intNDATE1)
+                            SubParameter(cmd, "TANTO", .lngTANTO)
+                            SubParameter(cmd, "MAKER", .intMAKER)
+                            SubParameter(cmd, "BUMON", .intBUMON)
+                            SubParameter(cmd, "JAN", .lngJAN)
+                            SubParameter(cmd, "TOKUBAI", .intTOKUBAI)
+                            SubParameter(cmd, "HAKUBN", .intHAKUBN)
+                            SubParameter(cmd, "HAHOU", .intHAHOU)
+                            SubParameter(cmd, "ITAK", .intITAK)
+                            SubParameter(cmd, "TAXKUBN", .intTAXKUBN)
+                            SubParameter(cmd, "KOSU", .decKOSU)
+                            SubParameter(cmd, "IRISUU", .intIRISUU)
+                            SubParameter(cmd, "DKIN", .decDKIN)
+                            SubParameter(cmd, "DKINS", .decDKINS)
+                            SubParameter(cmd, "UKIN", .decUKIN)
+                            SubParameter(cmd, "UKINS", .decUKINS)
+                            SubParameter(cmd, "MEMO1", .strMEMO1)
+                            SubParameter(cmd, "MEMO2", .strMEMO2)
+                            SubParameter(cmd, "HINBAN", .strHINBAN)
+                            SubParameter(cmd, "COLONO", .intCOLONO)
+                            SubParameter(cmd, "SIZENO", .intSIZENO)
+                            SubParameter(cmd, "KISETU", .intKISETU)
+                            SubParameter(cmd, "COLOR", .strCOLONAME)
+                            SubParameter(cmd, "SSIZE", .strSIZENAME)
+                            SubParameter(cmd, "TAGFLAG", .intTAG_Flag)
+                            SubParameter(cmd, "LABELNO", .intLABELNO)
+                            SubParameter(cmd, "BUMONNM", .strBumonNm)
+                            SubParameter(cmd, "KISETUNM", .strKISETUNM)
+                            SubParameter(cmd, "HINKUBNNM", .strHINKUBNNM)
+                            SubParameter(cmd, "TAGKOSU", .decTAGKOSU)
+                            SubParameter(cmd, "TAGTEIKA", .decTAGTEIKA)
+                            SubParameter(cmd, "NM", .strNAME)
+                            cmd.ExecuteNonQuery()
+                        End Using
+                    End With
+                Next intI
+
+                trnMate.Commit()
+            Catch ex As Exception
+                If trnMate IsNot Nothing Then trnMate.Rollback()
+                mobjcommDB.psbログ出力ERR(mstrPGMID, strSQL, ex)
+                Return False
+            End Try
+
+            Return True
         End Function
+
+        ' 伝票キーの条件を持つコマンド
+        Private Function FncKeyCommand(ByVal strSQL As String, ByVal trnMate As OracleTransaction) As OracleCommand
+            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
+            cmd.CommandText = strSQL
+            cmd.Transaction = trnMate
+            SubParameter(cmd, "KAISYA", mudtKey.intKAISYA)
+            SubParameter(cmd, "SDATE", mudtKey.intS_DATE)
+            SubParameter(cmd, "TENPO", mudtKey.intTENPO)
+            SubParameter(cmd, "KUBN", mudtKey.intKUBN)
+            SubParameter(cmd, "SIIRE", mudtKey.intSIIRE)
+            SubParameter(cmd, "DENP", mudtKey.intDENP)
+            Return cmd
+        End Function
+
+        Private Sub SubParameter(ByVal cmd As OracleCommand, ByVal strName As String, ByVal objValue As Object)
+            Dim param As OracleParameter = cmd.CreateParameter()
+            param.ParameterName = strName
+            param.Value = objValue
+            cmd.Parameters.Add(param)
+        End Sub
 
         Public Structure Data_M
             Public decDKIN As Decimal
