@@ -1744,9 +1744,9 @@ Err_Render:
             RaiseEvent ProgressChanged(intI)
         Next
 
-        ' The last slip is still buffered when the loop ends, so one more write is needed, and its
-        ' result becomes the return value.
-        Fnc実行処理 = FncHACYU_Write()  '発注登録
+        ' The last slip is still buffered when the loop ends, so one more write is needed. A
+        ' failure of that write or of an earlier flush makes the return value False.
+        Fnc実行処理 = Fnc実行処理 And FncHACYU_Write()  '発注登録
         Call SubData_New()
 
         If Fnc実行処理 Then
