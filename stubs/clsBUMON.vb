@@ -6,11 +6,30 @@ Namespace clsBUMON
         Public mcnnMate As OracleConnection
         Public mobjcommDB As mclsCommDB
         Public mudtBUMON(0) As mclsBUMON.Data
+
+        '---------------------------------------------------------------------
+        '機能      : 部門データ初期化
+        '---------------------------------------------------------------------
         Public Sub sub部門_Clear_All()
-            Throw New NotImplementedException("TODO")
+            ReDim mudtBUMON(0)
         End Sub
+
+        '---------------------------------------------------------------------
+        '機能      : 部門取得
+        '引数      : なし(mudtBUMON(0)の会社,CDがキー)
+        '返り値    : True = 該当あり、False = 該当なし
+        '---------------------------------------------------------------------
         Public Function fnc部門_get() As Boolean
-            Throw New NotImplementedException("TODO")
+            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
+            cmd.CommandText = "SELECT NVL(TAXNO, 0) AS TAXNO, NVL(SIRTAX, 0) AS SIRTAX FROM BUMON WHERE KAISYA = :KAISYA AND CD = :CD"
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mudtBUMON(0).mintKAISYA})
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "CD", .Value = mudtBUMON(0).mintCD})
+            Using rdr As OracleDataReader = cmd.ExecuteReader()
+                If Not rdr.Read() Then Return False
+                mudtBUMON(0).mintTAXNO = rdr("TAXNO")
+                mudtBUMON(0).mintSIRTAX = rdr("SIRTAX")
+            End Using
+            Return True
         End Function
 
         Public Structure Data

@@ -6,8 +6,21 @@ Namespace clsCLASS
         Public mcnnMate As OracleConnection
         Public mobjcommDB As mclsCommDB
         Public mintKaisya As Integer
+
+        '---------------------------------------------------------------------
+        '機能      : クラス一覧をDataTableへ読込
+        '引数      : dtb = 呼出側がキー列(CD)を作ったDataTable
+        '返り値    : True = 正常
+        '---------------------------------------------------------------------
         Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
-            Throw New NotImplementedException("TODO")
+            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
+            cmd.CommandText = "SELECT CD FROM CLASS WHERE KAISYA = :KAISYA ORDER BY CD"
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKaisya})
+            Using rdr As OracleDataReader = cmd.ExecuteReader()
+                dtb.Clear()
+                dtb.Load(rdr, LoadOption.OverwriteChanges)
+            End Using
+            Return True
         End Function
     End Class
 

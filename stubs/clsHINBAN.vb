@@ -6,8 +6,21 @@ Namespace clsHINBAN
         Public mcnnMate As OracleConnection
         Public mobjcommDB As mclsCommDB
         Public mintKAISYA As Integer
+
+        '---------------------------------------------------------------------
+        '機能      : 品番一覧(MAKER,HINBAN)をDataTableへ読込
+        '引数      : dtb = 呼出側がキー列(MAKER,HINBAN)を作ったDataTable
+        '返り値    : True = 正常
+        '---------------------------------------------------------------------
         Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
-            Throw New NotImplementedException("TODO")
+            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
+            cmd.CommandText = "SELECT MAKER, HINBAN FROM HINBAN WHERE KAISYA = :KAISYA ORDER BY MAKER, HINBAN"
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKAISYA})
+            Using rdr As OracleDataReader = cmd.ExecuteReader()
+                dtb.Clear()
+                dtb.Load(rdr, LoadOption.OverwriteChanges)
+            End Using
+            Return True
         End Function
     End Class
 

@@ -7,11 +7,42 @@ Namespace clsSNAME
         Public mobjcommDB As mclsCommDB
         Public mintKaisya As Integer
         Public mudtSNAME(0) As mclsSNAME.Data
+
+        '---------------------------------------------------------------------
+        '機能      : その他名取得
+        '引数      : なし(mudtSNAME(0)の会社,MAIN,SUBがキー)
+        '返り値    : True = 該当あり、False = 該当なし
+        '---------------------------------------------------------------------
         Public Function fncその他名_get() As Boolean
-            Throw New NotImplementedException("TODO")
+            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
+            cmd.CommandText = "SELECT NVL(VALUE1, 0) AS VALUE1, NVL(VALUE2, 0) AS VALUE2 FROM SNAME" &
+                " WHERE KAISYA = :KAISYA AND MAIN = :MAIN AND SUB = :SUB"
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mudtSNAME(0).mintKAISYA})
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "MAIN", .Value = mudtSNAME(0).mintMAIN})
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "SUB", .Value = mudtSNAME(0).mlngSUB})
+            Using rdr As OracleDataReader = cmd.ExecuteReader()
+                If Not rdr.Read() Then Return False
+                mudtSNAME(0).mdecVALUE1 = rdr("VALUE1")
+                mudtSNAME(0).mdecVALUE2 = rdr("VALUE2")
+            End Using
+            Return True
         End Function
+
+        '---------------------------------------------------------------------
+        '機能      : その他名一覧(MAIN,SUB,NM)をDataTableへ読込
+        '引数      : dtb = 呼出側がキー列(Main,Sub)を作ったDataTable
+        '返り値    : True = 正常
+        '備考      : NMは名称表示(GetNM_MySname,GetSNameNm)が読む
+        '---------------------------------------------------------------------
         Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
-            Throw New NotImplementedException("TODO")
+            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
+            cmd.CommandText = "SELECT MAIN, SUB, NVL(NM, ' ') AS NM FROM SNAME WHERE KAISYA = :KAISYA ORDER BY MAIN, SUB"
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKaisya})
+            Using rdr As OracleDataReader = cmd.ExecuteReader()
+                dtb.Clear()
+                dtb.Load(rdr, LoadOption.OverwriteChanges)
+            End Using
+            Return True
         End Function
 
         Public Structure Data

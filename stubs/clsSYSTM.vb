@@ -6,11 +6,29 @@ Namespace clsSYSTM
         Public mcnnMate As OracleConnection
         Public mobjcommDB As mclsCommDB
         Public mudtSYSTM(0) As mclsSYSTM.Data
+
+        '---------------------------------------------------------------------
+        '機能      : システムデータ初期化
+        '---------------------------------------------------------------------
         Public Sub subシステム_Clear_All()
-            Throw New NotImplementedException("TODO")
+            ReDim mudtSYSTM(0)
         End Sub
+
+        '---------------------------------------------------------------------
+        '機能      : システム取得
+        '引数      : なし(mudtSYSTM(0)の会社がキー)
+        '返り値    : True = 該当あり、False = 該当なし
+        '---------------------------------------------------------------------
         Public Function fncシステム_get() As Boolean
-            Throw New NotImplementedException("TODO")
+            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
+            cmd.CommandText = "SELECT NVL(HASU, 0) AS HASU, NVL(HADENGYO, 0) AS HADENGYO FROM SYSTM WHERE KAISYA = :KAISYA"
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mudtSYSTM(0).mintKAISYA})
+            Using rdr As OracleDataReader = cmd.ExecuteReader()
+                If Not rdr.Read() Then Return False
+                mudtSYSTM(0).mintHASU = rdr("HASU")
+                mudtSYSTM(0).mintHADENGYO = rdr("HADENGYO")
+            End Using
+            Return True
         End Function
 
         Public Structure Data

@@ -10,11 +10,41 @@ Namespace clsTANTO
         Public mintPassWord As Integer
         Public mstrTANTO_Name As String
         Public mintLevel As Integer
+
+        '---------------------------------------------------------------------
+        '機能      : 担当者チェック
+        '引数      : なし(mintKAISYA,mlngCDがキー)
+        '返り値    : True = 登録あり(名称,パスワード,レベルをセット)、False = 未登録
+        '---------------------------------------------------------------------
         Public Function fncTANTO_Check() As Boolean
-            Throw New NotImplementedException("TODO")
+            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
+            cmd.CommandText = "SELECT NVL(NM, ' ') AS NM, NVL(PASSWORD, 0) AS PASSWORD, NVL(LEVEL, 0) AS LEVEL" &
+                " FROM TANTO WHERE KAISYA = :KAISYA AND CD = :CD"
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKAISYA})
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "CD", .Value = mlngCD})
+            Using rdr As OracleDataReader = cmd.ExecuteReader()
+                If Not rdr.Read() Then Return False
+                mstrTANTO_Name = rdr("NM")
+                mintPassWord = rdr("PASSWORD")
+                mintLevel = rdr("LEVEL")
+            End Using
+            Return True
         End Function
+
+        '---------------------------------------------------------------------
+        '機能      : 担当者一覧をDataTableへ読込
+        '引数      : dtb = 呼出側がキー列(CD)を作ったDataTable
+        '返り値    : True = 正常
+        '---------------------------------------------------------------------
         Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
-            Throw New NotImplementedException("TODO")
+            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
+            cmd.CommandText = "SELECT CD FROM TANTO WHERE KAISYA = :KAISYA ORDER BY CD"
+            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKAISYA})
+            Using rdr As OracleDataReader = cmd.ExecuteReader()
+                dtb.Clear()
+                dtb.Load(rdr, LoadOption.OverwriteChanges)
+            End Using
+            Return True
         End Function
     End Class
 
