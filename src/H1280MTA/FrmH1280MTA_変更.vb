@@ -1,6 +1,8 @@
 Namespace H1280MTA
     ''' <summary>
     ''' 商品CSV定義の変更画面。
+    ''' One row per field of hXml画面定義. 登録 writes the definition to the product sub-form's
+    ''' mstrXml画面定義_File and sets gblnSetFlag; 中止 closes with no change.
     ''' </summary>
     Public Class FrmH1280MTA_変更
         Inherits System.Windows.Forms.Form
@@ -8,5 +10,19 @@ Namespace H1280MTA
         Public hXml画面定義 As mFrmH1280MTA.XmlData
         Public gblnRead_only As Boolean
         Public gblnSetFlag As Boolean
+
+        Private mstrXml画面定義_File As String
+        Private mgrd定義 As DataGridView
+
+        Private Sub FrmH1280MTA_変更_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+            mstrXml画面定義_File = fnc主画面().mH1280MTA.mstrXml画面定義_File
+            mgrd定義 = fnc画面作成(Me, "商品ＣＳＶ取込　定義変更", hXml画面定義, mstrXml画面定義_File, gblnRead_only, AddressOf sub登録)
+        End Sub
+
+        Private Sub sub登録()
+            hXml画面定義 = fnc定義登録(mgrd定義, hXml画面定義, mstrXml画面定義_File)
+            gblnSetFlag = True
+            Me.Close()
+        End Sub
     End Class
 End Namespace
