@@ -316,9 +316,10 @@ Module ModH0291HO_Main
         For Each strFile In Directory.GetFiles(strFolder, strFileHead & "_*.csv")
 
             ' The file name is expected to be the head, an underscore, an eight-digit yyyyMMdd
-            ' stamp and ".csv". Stripping the folder, then the backslash and head, then the
-            ' extension leaves only the stamp.
-            strDATE = Replace(Replace(Replace(strFile, strFolder, ""), "\" & strFileHead & "_", ""), ".csv", "")
+            ' stamp and ".csv". Taking the file's own name without its extension and cutting the
+            ' head and underscore from its start leaves only the stamp, whatever separator the
+            ' folder path uses.
+            strDATE = Mid(Path.GetFileNameWithoutExtension(strFile), Len(strFileHead & "_") + 1)
             ' Option Strict is Off, so the stamp text is converted to Integer implicitly. The text
             ' between the head and ".csv" must be a plain number for this step to succeed.
             intDATE = strDATE

@@ -566,6 +566,18 @@ Public Class mFrmH0291HO
                     subXml_画面定義_Read()
                     sub画面初期化()
                 End If
+            Case C_商品実行
+                ' 処理 is the rows without errors, 登録 the rows the run stamped as written to the
+                ' product master. gintTouroku_ICo/_UCo are not used: the order step (items 106 to
+                ' 110) sets both back to 0. The NG note shows once the NG log exists.
+                If MateMessageBox.Show(AddressOf mH1280MTA.sub実行処理) Then
+                    Fnc実行後処理_SYOHN(ReadedSyohnFileList)
+                    SyohnResultPanel.SyoriCount = H1280MTA.ModH1280MTA_Main.gintYukouMax
+                    SyohnResultPanel.TourokuCount = H1280MTA.ModH1280MTA_Main.gudtSYOHN.Count(Function(udt) udt.mintSyoriDate <> 0)
+                    SyohnResultPanel.NgFilePath = H1280MTA.ModH1280MTA_Main.gstrNGFile
+                End If
+                Fkey(10) = False
+                subFkey_Function()
         End Select
     End Sub
     ''' <summary>
