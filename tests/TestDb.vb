@@ -1,11 +1,13 @@
-' Test helper: the test database started by stubs/db/pg.sh (H0291HO_PGPORT, default 5432).
+' Test helper: the test database that tests/run.sh loads with stubs/db/pg.sh (H0291HO_PGPORT,
+' default 5432; H0291HO_DB, default mate_test, so that the program's own database keeps its seed).
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Friend Module TestDb
     Public ReadOnly Property ConnectionString As String
         Get
             Dim port = If(Environment.GetEnvironmentVariable("H0291HO_PGPORT"), "5432")
-            Return "User Id=mate;Password=mate;Data Source=127.0.0.1:" & port & "/mate"
+            Dim db = If(Environment.GetEnvironmentVariable("H0291HO_DB"), "mate_test")
+            Return "User Id=mate;Password=mate;Data Source=127.0.0.1:" & port & "/" & db
         End Get
     End Property
 

@@ -3,6 +3,7 @@
 # tests under Mono inside a virtual display, and ends with the line "N passed, N failed".
 set -uo pipefail
 top=$(cd "$(dirname "$0")/.." && pwd)
+export H0291HO_DB=${H0291HO_DB:-mate_test}
 "$top/stubs/db/pg.sh" start || exit 1
 "$top/stubs/db/pg.sh" reset || exit 1
 log=$(mktemp)
