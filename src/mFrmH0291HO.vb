@@ -566,6 +566,22 @@ Public Class mFrmH0291HO
                     subXml_画面定義_Read()
                     sub画面初期化()
                 End If
+            Case C_表示
+                gintPrintType = 1
+                Dim frmRptPrint As New mFrmRptPrint
+                frmRptPrint.ShowDialog()
+            Case C_印字
+                gintPrintType = 2
+                Dim frmRptPrint As New mFrmRptPrint
+                frmRptPrint.ShowDialog()
+            Case C_ＰＤＦ
+                If subPDFFile_Out() = 0 Then
+                    gintPrintType = 3
+                    Dim frmRptPrint As New mFrmRptPrint
+                    frmRptPrint.ShowDialog()
+                End If
+            Case C_ＣＳＶ
+                subＣＳＶ書出処理()
         End Select
     End Sub
     ''' <summary>
