@@ -530,42 +530,30 @@ Public Class mFrmH0291HO
                 Me.Close()
             Case C_中止
                 sub画面初期化()
+            Case C_表示
+                gintPrintType = 1
+                Dim frmRptPrint As New mFrmRptPrint
+                frmRptPrint.ShowDialog()
+            Case C_印字
+                gintPrintType = 2
+                Dim frmRptPrint As New mFrmRptPrint
+                frmRptPrint.ShowDialog()
+            Case C_ＰＤＦ
+                If subPDFFile_Out() = 0 Then
+                    gintPrintType = 3
+                    Dim frmRptPrint As New mFrmRptPrint
+                    frmRptPrint.ShowDialog()
+                End If
+            Case C_ＣＳＶ
+                subＣＳＶ書出処理()
             Case C_商品読込
                 MateMessageBox.Show(AddressOf ReadSyohnCsv)
                 SyohnResultPanel.OkCount = H1280MTA.ModH1280MTA_Main.gintOK_Co
                 SyohnResultPanel.NgCount = H1280MTA.ModH1280MTA_Main.gintNG_Co
                 SwitchPrintButton()
-                Fkey(3) = True
                 Fkey(10) = H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co > 0
+                If Fkey(10) Then Fkey(3) = True
                 subFkey_Function()
-            Case C_発配読込
-                MateMessageBox.Show(AddressOf ReadHacyuCsv)
-                MateMessageBox.Show(AddressOf ReadHaibnCsv)
-                HacyuResultPanel.OkCount = H0291MT.ModH0291MT_Main.gintOK_Co
-                HacyuResultPanel.NgCount = H0291MT.ModH0291MT_Main.gintNG_Co
-                HaibnResultPanel.OkCount = gintOK_Co
-                HaibnResultPanel.NgCount = gintNG_Co
-                SwitchPrintButton()
-                Fkey(3) = True
-                Fkey(12) = H0291MT.ModH0291MT_Main.gstrCSV_File_Co + gstrCSV_File_Co > 0
-                subFkey_Function()
-            Case C_担当, C_検索
-                subHome_Key_Down(0)
-            Case C_商品定義
-                If mH1280MTA.sub変更() Then
-                    mH1280MTA.subXml_画面定義_Read()
-                    sub画面初期化()
-                End If
-            Case C_発注定義
-                If mH0921MT.sub変更() Then
-                    mH0921MT.subXml_画面定義_Read()
-                    sub画面初期化()
-                End If
-            Case C_配分定義
-                If sub変更() Then
-                    subXml_画面定義_Read()
-                    sub画面初期化()
-                End If
             Case C_商品実行
                 ' 処理 is the rows without errors, 登録 the rows the run stamped as written to the
                 ' product master. gintTouroku_ICo/_UCo are not used: the order step (items 106 to
@@ -577,6 +565,17 @@ Public Class mFrmH0291HO
                     SyohnResultPanel.NgFilePath = H1280MTA.ModH1280MTA_Main.gstrNGFile
                 End If
                 Fkey(10) = False
+                subFkey_Function()
+            Case C_発配読込
+                MateMessageBox.Show(AddressOf ReadHacyuCsv)
+                MateMessageBox.Show(AddressOf ReadHaibnCsv)
+                HacyuResultPanel.OkCount = H0291MT.ModH0291MT_Main.gintOK_Co
+                HacyuResultPanel.NgCount = H0291MT.ModH0291MT_Main.gintNG_Co
+                HaibnResultPanel.OkCount = gintOK_Co
+                HaibnResultPanel.NgCount = gintNG_Co
+                SwitchPrintButton()
+                Fkey(12) = H0291MT.ModH0291MT_Main.gstrCSV_File_Co + gstrCSV_File_Co > 0
+                If Fkey(12) Then Fkey(3) = True
                 subFkey_Function()
             Case C_発配実行
                 ' 発注と配分はそれぞれ別に書き込む。失敗した種類はログもファイル移動もしない:
@@ -598,22 +597,23 @@ Public Class mFrmH0291HO
                 HaibnResultPanel.NgFilePath = gstrNGFile
                 Fkey(12) = False
                 subFkey_Function()
-            Case C_表示
-                gintPrintType = 1
-                Dim frmRptPrint As New mFrmRptPrint
-                frmRptPrint.ShowDialog()
-            Case C_印字
-                gintPrintType = 2
-                Dim frmRptPrint As New mFrmRptPrint
-                frmRptPrint.ShowDialog()
-            Case C_ＰＤＦ
-                If subPDFFile_Out() = 0 Then
-                    gintPrintType = 3
-                    Dim frmRptPrint As New mFrmRptPrint
-                    frmRptPrint.ShowDialog()
+            Case C_担当, C_検索
+                subHome_Key_Down(0)
+            Case C_商品定義
+                If mH1280MTA.sub変更() Then
+                    mH1280MTA.subXml_画面定義_Read()
+                    sub画面初期化()
                 End If
-            Case C_ＣＳＶ
-                subＣＳＶ書出処理()
+            Case C_発注定義
+                If mH0921MT.sub変更() Then
+                    mH0921MT.subXml_画面定義_Read()
+                    sub画面初期化()
+                End If
+            Case C_配分定義
+                If sub変更() Then
+                    subXml_画面定義_Read()
+                    sub画面初期化()
+                End If
         End Select
     End Sub
     ''' <summary>
