@@ -114,6 +114,8 @@ Namespace cntFkeyPanel
             End If
             If mcntFPintF_FUNC(intSlot) = True Then
                 RaiseEvent cntFkey_Down(intSlot)
+                ' Under Mono the form does not get the keyboard back by itself after a handler's dialog.
+                FindForm()?.Focus()
             End If
         End Sub
 
