@@ -20,11 +20,7 @@ Namespace clsBUMON
         '返り値    : True = 該当あり、False = 該当なし
         '---------------------------------------------------------------------
         Public Function fnc部門_get() As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT NVL(TAXNO, 0) AS TAXNO, NVL(SIRTAX, 0) AS SIRTAX FROM BUMON WHERE KAISYA = :KAISYA AND CD = :CD"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mudtBUMON(0).mintKAISYA})
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "CD", .Value = mudtBUMON(0).mintCD})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
+            Using rdr As OracleDataReader = fncSQL_Command(mcnnMate, "SELECT NVL(TAXNO, 0) AS TAXNO, NVL(SIRTAX, 0) AS SIRTAX FROM BUMON WHERE KAISYA = :KAISYA AND CD = :CD", "KAISYA", mudtBUMON(0).mintKAISYA, "CD", mudtBUMON(0).mintCD).ExecuteReader()
                 If Not rdr.Read() Then Return False
                 mudtBUMON(0).mintTAXNO = rdr("TAXNO")
                 mudtBUMON(0).mintSIRTAX = rdr("SIRTAX")

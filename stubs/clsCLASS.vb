@@ -13,14 +13,7 @@ Namespace clsCLASS
         '返り値    : True = 正常
         '---------------------------------------------------------------------
         Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT CD FROM CLASS WHERE KAISYA = :KAISYA ORDER BY CD"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKaisya})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
-                dtb.Clear()
-                dtb.Load(rdr, LoadOption.OverwriteChanges)
-            End Using
-            Return True
+            Return fncSQL_Load(mcnnMate, "SELECT CD FROM CLASS WHERE KAISYA = :KAISYA ORDER BY CD", dtb, "KAISYA", mintKaisya)
         End Function
     End Class
 

@@ -13,14 +13,7 @@ Namespace clsHINBAN
         '返り値    : True = 正常
         '---------------------------------------------------------------------
         Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT MAKER, HINBAN FROM HINBAN WHERE KAISYA = :KAISYA ORDER BY MAKER, HINBAN"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKAISYA})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
-                dtb.Clear()
-                dtb.Load(rdr, LoadOption.OverwriteChanges)
-            End Using
-            Return True
+            Return fncSQL_Load(mcnnMate, "SELECT MAKER, HINBAN FROM HINBAN WHERE KAISYA = :KAISYA ORDER BY MAKER, HINBAN", dtb, "KAISYA", mintKAISYA)
         End Function
     End Class
 

@@ -14,14 +14,7 @@ Namespace clsMAKER
         '備考      : NMは名称表示(GetNM_MyTable)が読む
         '---------------------------------------------------------------------
         Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT CD, NVL(NM, ' ') AS NM FROM MAKER WHERE KAISYA = :KAISYA ORDER BY CD"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKaisya})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
-                dtb.Clear()
-                dtb.Load(rdr, LoadOption.OverwriteChanges)
-            End Using
-            Return True
+            Return fncSQL_Load(mcnnMate, "SELECT CD, NVL(NM, ' ') AS NM FROM MAKER WHERE KAISYA = :KAISYA ORDER BY CD", dtb, "KAISYA", mintKaisya)
         End Function
     End Class
 

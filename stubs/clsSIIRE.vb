@@ -21,11 +21,7 @@ Namespace clsSIIRE
         '返り値    : True = 該当あり、False = 該当なし
         '---------------------------------------------------------------------
         Public Function fnc仕入先_get() As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT NVL(CYOUAI, 0) AS CYOUAI FROM SIIRE WHERE KAISYA = :KAISYA AND CD = :CD"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mudtSIIRE(0).mintKAISYA})
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "CD", .Value = mudtSIIRE(0).mintCD})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
+            Using rdr As OracleDataReader = fncSQL_Command(mcnnMate, "SELECT NVL(CYOUAI, 0) AS CYOUAI FROM SIIRE WHERE KAISYA = :KAISYA AND CD = :CD", "KAISYA", mudtSIIRE(0).mintKAISYA, "CD", mudtSIIRE(0).mintCD).ExecuteReader()
                 If Not rdr.Read() Then Return False
                 mudtSIIRE(0).mintCYOUAI = rdr("CYOUAI")
             End Using
@@ -38,14 +34,7 @@ Namespace clsSIIRE
         '返り値    : True = 正常
         '---------------------------------------------------------------------
         Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT CD FROM SIIRE WHERE KAISYA = :KAISYA ORDER BY CD"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKAISYA})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
-                dtb.Clear()
-                dtb.Load(rdr, LoadOption.OverwriteChanges)
-            End Using
-            Return True
+            Return fncSQL_Load(mcnnMate, "SELECT CD FROM SIIRE WHERE KAISYA = :KAISYA ORDER BY CD", dtb, "KAISYA", mintKAISYA)
         End Function
 
         Public Structure Data

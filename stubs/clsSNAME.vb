@@ -14,13 +14,8 @@ Namespace clsSNAME
         '返り値    : True = 該当あり、False = 該当なし
         '---------------------------------------------------------------------
         Public Function fncその他名_get() As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT NVL(VALUE1, 0) AS VALUE1, NVL(VALUE2, 0) AS VALUE2 FROM SNAME" &
-                " WHERE KAISYA = :KAISYA AND MAIN = :MAIN AND SUB = :SUB"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mudtSNAME(0).mintKAISYA})
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "MAIN", .Value = mudtSNAME(0).mintMAIN})
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "SUB", .Value = mudtSNAME(0).mlngSUB})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
+            Using rdr As OracleDataReader = fncSQL_Command(mcnnMate, "SELECT NVL(VALUE1, 0) AS VALUE1, NVL(VALUE2, 0) AS VALUE2 FROM SNAME" &
+                " WHERE KAISYA = :KAISYA AND MAIN = :MAIN AND SUB = :SUB", "KAISYA", mudtSNAME(0).mintKAISYA, "MAIN", mudtSNAME(0).mintMAIN, "SUB", mudtSNAME(0).mlngSUB).ExecuteReader()
                 If Not rdr.Read() Then Return False
                 mudtSNAME(0).mdecVALUE1 = rdr("VALUE1")
                 mudtSNAME(0).mdecVALUE2 = rdr("VALUE2")
@@ -35,14 +30,7 @@ Namespace clsSNAME
         '備考      : NMは名称表示(GetNM_MySname,GetSNameNm)が読む
         '---------------------------------------------------------------------
         Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT MAIN, SUB, NVL(NM, ' ') AS NM FROM SNAME WHERE KAISYA = :KAISYA ORDER BY MAIN, SUB"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKaisya})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
-                dtb.Clear()
-                dtb.Load(rdr, LoadOption.OverwriteChanges)
-            End Using
-            Return True
+            Return fncSQL_Load(mcnnMate, "SELECT MAIN, SUB, NVL(NM, ' ') AS NM FROM SNAME WHERE KAISYA = :KAISYA ORDER BY MAIN, SUB", dtb, "KAISYA", mintKaisya)
         End Function
 
         Public Structure Data

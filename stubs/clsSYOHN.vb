@@ -51,12 +51,7 @@ Namespace clsSYOHN
             strSQL = strSQL & " FROM SYOHN "
             strSQL = strSQL & " WHERE KAISYA = :KAISYA AND TENPO = :TENPO AND CD = :CD "
 
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = strSQL
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mudtSYOHN(0).mintKAISYA})
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "TENPO", .Value = mudtSYOHN(0).mintTENPO})
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "CD", .Value = mudtSYOHN(0).mlngCD})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
+            Using rdr As OracleDataReader = fncSQL_Command(mcnnMate, strSQL, "KAISYA", mudtSYOHN(0).mintKAISYA, "TENPO", mudtSYOHN(0).mintTENPO, "CD", mudtSYOHN(0).mlngCD).ExecuteReader()
                 If Not rdr.Read() Then Return False
                 With mudtSYOHN(0)
                     .mdecDKIN = rdr("DKIN")
@@ -93,12 +88,8 @@ Namespace clsSYOHN
             Dim lngFrom As Long = CLng(intJAN_Head) * 100000000000L
             Dim lngBody As Long
 
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT NVL(MAX(CD), 0) AS CD FROM SYOHN WHERE KAISYA = :KAISYA AND CD BETWEEN :FROM_CD AND :TO_CD"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKaisya})
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "FROM_CD", .Value = lngFrom})
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "TO_CD", .Value = lngFrom + 99999999999L})
-            Dim lngMax As Long = CLng(cmd.ExecuteScalar())
+            Dim lngMax As Long = CLng(fncSQL_Command(mcnnMate, "SELECT NVL(MAX(CD), 0) AS CD FROM SYOHN WHERE KAISYA = :KAISYA AND CD BETWEEN :FROM_CD AND :TO_CD",
+                "KAISYA", mintKaisya, "FROM_CD", lngFrom, "TO_CD", lngFrom + 99999999999L).ExecuteScalar())
             ' 取込の各行は登録前に払い出すので、前回払い出した番号より先へ進める
             If mlngAuto_JAN_Last \ 100000000000L = intJAN_Head AndAlso mlngAuto_JAN_Last > lngMax Then
                 lngMax = mlngAuto_JAN_Last

@@ -20,10 +20,7 @@ Namespace clsSYSTM
         '返り値    : True = 該当あり、False = 該当なし
         '---------------------------------------------------------------------
         Public Function fncシステム_get() As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT NVL(HASU, 0) AS HASU, NVL(HADENGYO, 0) AS HADENGYO FROM SYSTM WHERE KAISYA = :KAISYA"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mudtSYSTM(0).mintKAISYA})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
+            Using rdr As OracleDataReader = fncSQL_Command(mcnnMate, "SELECT NVL(HASU, 0) AS HASU, NVL(HADENGYO, 0) AS HADENGYO FROM SYSTM WHERE KAISYA = :KAISYA", "KAISYA", mudtSYSTM(0).mintKAISYA).ExecuteReader()
                 If Not rdr.Read() Then Return False
                 mudtSYSTM(0).mintHASU = rdr("HASU")
                 mudtSYSTM(0).mintHADENGYO = rdr("HADENGYO")

@@ -17,12 +17,8 @@ Namespace clsTANTO
         '返り値    : True = 登録あり(名称,パスワード,レベルをセット)、False = 未登録
         '---------------------------------------------------------------------
         Public Function fncTANTO_Check() As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT NVL(NM, ' ') AS NM, NVL(PASSWORD, 0) AS PASSWORD, NVL(LEVEL, 0) AS LEVEL" &
-                " FROM TANTO WHERE KAISYA = :KAISYA AND CD = :CD"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKAISYA})
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "CD", .Value = mlngCD})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
+            Using rdr As OracleDataReader = fncSQL_Command(mcnnMate, "SELECT NVL(NM, ' ') AS NM, NVL(PASSWORD, 0) AS PASSWORD, NVL(LEVEL, 0) AS LEVEL" &
+                " FROM TANTO WHERE KAISYA = :KAISYA AND CD = :CD", "KAISYA", mintKAISYA, "CD", mlngCD).ExecuteReader()
                 If Not rdr.Read() Then Return False
                 mstrTANTO_Name = rdr("NM")
                 mintPassWord = rdr("PASSWORD")
@@ -37,14 +33,7 @@ Namespace clsTANTO
         '返り値    : True = 正常
         '---------------------------------------------------------------------
         Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT CD FROM TANTO WHERE KAISYA = :KAISYA ORDER BY CD"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKAISYA})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
-                dtb.Clear()
-                dtb.Load(rdr, LoadOption.OverwriteChanges)
-            End Using
-            Return True
+            Return fncSQL_Load(mcnnMate, "SELECT CD FROM TANTO WHERE KAISYA = :KAISYA ORDER BY CD", dtb, "KAISYA", mintKAISYA)
         End Function
     End Class
 

@@ -17,12 +17,8 @@ Namespace clsTAXMF
         '返り値    : True = 登録あり(切替日,税率1,税率2をセット)、False = 未登録
         '---------------------------------------------------------------------
         Public Function fncTAXMF_Check() As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT NVL(ZDATE, 0) AS ZDATE, NVL(RITU1, 0) AS RITU1, NVL(RITU2, 0) AS RITU2" &
-                " FROM TAXMF WHERE KAISYA = :KAISYA AND CD = :CD"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKAISYA})
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "CD", .Value = mintCD})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
+            Using rdr As OracleDataReader = fncSQL_Command(mcnnMate, "SELECT NVL(ZDATE, 0) AS ZDATE, NVL(RITU1, 0) AS RITU1, NVL(RITU2, 0) AS RITU2" &
+                " FROM TAXMF WHERE KAISYA = :KAISYA AND CD = :CD", "KAISYA", mintKAISYA, "CD", mintCD).ExecuteReader()
                 If Not rdr.Read() Then Return False
                 mintZDATE = rdr("ZDATE")
                 mdecRITU1 = rdr("RITU1")

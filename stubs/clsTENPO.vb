@@ -14,14 +14,7 @@ Namespace clsTENPO
         '備考      : 列名は大文字小文字を区別せずに呼出側の列へ入る
         '---------------------------------------------------------------------
         Public Function fncSQL_DataTable_Index_Get(ByRef dtb As DataTable) As Boolean
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = "SELECT CD FROM TENPO WHERE KAISYA = :KAISYA ORDER BY CD"
-            cmd.Parameters.Add(New OracleParameter With {.ParameterName = "KAISYA", .Value = mintKAISYA})
-            Using rdr As OracleDataReader = cmd.ExecuteReader()
-                dtb.Clear()
-                dtb.Load(rdr, LoadOption.OverwriteChanges)
-            End Using
-            Return True
+            Return fncSQL_Load(mcnnMate, "SELECT CD FROM TENPO WHERE KAISYA = :KAISYA ORDER BY CD", dtb, "KAISYA", mintKAISYA)
         End Function
     End Class
 
