@@ -44,9 +44,9 @@ Namespace clsHACY
                          " VALUES (:KAISYA, :SDATE, :TENPO, :KUBN, :SIIRE, :DENP, :TANTO," & _
                          " TO_NUMBER(TO_CHAR(sysdate, 'YYYYMMDD')), TO_NUMBER(TO_CHAR(sysdate, 'HH24MISS')), :TNMTNO, :PGMID)"
                 Using cmd As OracleCommand = FncKeyCommand(strSQL, trnMate)
-                    SubParameter(cmd, "TANTO", mlngTANTO)
-                    SubParameter(cmd, "TNMTNO", mintTNMTNO)
-                    SubParameter(cmd, "PGMID", mstrPGMID)
+                    subSQL_Parameter(cmd, "TANTO", mlngTANTO)
+                    subSQL_Parameter(cmd, "TNMTNO", mintTNMTNO)
+                    subSQL_Parameter(cmd, "PGMID", mstrPGMID)
                     cmd.ExecuteNonQuery()
                 End Using
 
@@ -62,42 +62,42 @@ Namespace clsHACY
                 For intI = 1 To mintM_udt_Max
                     With mudtM(intI)
                         Using cmd As OracleCommand = FncKeyCommand(strSQL, trnMate)
-                            SubParameter(cmd, "MEISAI", intI)
-                            SubParameter(cmd, "GYO", .intGYO)
-                            SubParameter(cmd, "LINE", .intLine)
-                            SubParameter(cmd, "NDATE", .intNDATE)
-                            SubParameter(cmd, "NDATE1", .intNDATE1)
-                            SubParameter(cmd, "TANTO", .lngTANTO)
-                            SubParameter(cmd, "MAKER", .intMAKER)
-                            SubParameter(cmd, "BUMON", .intBUMON)
-                            SubParameter(cmd, "JAN", .lngJAN)
-                            SubParameter(cmd, "TOKUBAI", .intTOKUBAI)
-                            SubParameter(cmd, "HAKUBN", .intHAKUBN)
-                            SubParameter(cmd, "HAHOU", .intHAHOU)
-                            SubParameter(cmd, "ITAK", .intITAK)
-                            SubParameter(cmd, "TAXKUBN", .intTAXKUBN)
-                            SubParameter(cmd, "KOSU", .decKOSU)
-                            SubParameter(cmd, "IRISUU", .intIRISUU)
-                            SubParameter(cmd, "DKIN", .decDKIN)
-                            SubParameter(cmd, "DKINS", .decDKINS)
-                            SubParameter(cmd, "UKIN", .decUKIN)
-                            SubParameter(cmd, "UKINS", .decUKINS)
-                            SubParameter(cmd, "MEMO1", .strMEMO1)
-                            SubParameter(cmd, "MEMO2", .strMEMO2)
-                            SubParameter(cmd, "HINBAN", .strHINBAN)
-                            SubParameter(cmd, "COLONO", .intCOLONO)
-                            SubParameter(cmd, "SIZENO", .intSIZENO)
-                            SubParameter(cmd, "KISETU", .intKISETU)
-                            SubParameter(cmd, "COLOR", .strCOLONAME)
-                            SubParameter(cmd, "SSIZE", .strSIZENAME)
-                            SubParameter(cmd, "TAGFLAG", .intTAG_Flag)
-                            SubParameter(cmd, "LABELNO", .intLABELNO)
-                            SubParameter(cmd, "BUMONNM", .strBumonNm)
-                            SubParameter(cmd, "KISETUNM", .strKISETUNM)
-                            SubParameter(cmd, "HINKUBNNM", .strHINKUBNNM)
-                            SubParameter(cmd, "TAGKOSU", .decTAGKOSU)
-                            SubParameter(cmd, "TAGTEIKA", .decTAGTEIKA)
-                            SubParameter(cmd, "NM", .strNAME)
+                            subSQL_Parameter(cmd, "MEISAI", intI)
+                            subSQL_Parameter(cmd, "GYO", .intGYO)
+                            subSQL_Parameter(cmd, "LINE", .intLine)
+                            subSQL_Parameter(cmd, "NDATE", .intNDATE)
+                            subSQL_Parameter(cmd, "NDATE1", .intNDATE1)
+                            subSQL_Parameter(cmd, "TANTO", .lngTANTO)
+                            subSQL_Parameter(cmd, "MAKER", .intMAKER)
+                            subSQL_Parameter(cmd, "BUMON", .intBUMON)
+                            subSQL_Parameter(cmd, "JAN", .lngJAN)
+                            subSQL_Parameter(cmd, "TOKUBAI", .intTOKUBAI)
+                            subSQL_Parameter(cmd, "HAKUBN", .intHAKUBN)
+                            subSQL_Parameter(cmd, "HAHOU", .intHAHOU)
+                            subSQL_Parameter(cmd, "ITAK", .intITAK)
+                            subSQL_Parameter(cmd, "TAXKUBN", .intTAXKUBN)
+                            subSQL_Parameter(cmd, "KOSU", .decKOSU)
+                            subSQL_Parameter(cmd, "IRISUU", .intIRISUU)
+                            subSQL_Parameter(cmd, "DKIN", .decDKIN)
+                            subSQL_Parameter(cmd, "DKINS", .decDKINS)
+                            subSQL_Parameter(cmd, "UKIN", .decUKIN)
+                            subSQL_Parameter(cmd, "UKINS", .decUKINS)
+                            subSQL_Parameter(cmd, "MEMO1", .strMEMO1)
+                            subSQL_Parameter(cmd, "MEMO2", .strMEMO2)
+                            subSQL_Parameter(cmd, "HINBAN", .strHINBAN)
+                            subSQL_Parameter(cmd, "COLONO", .intCOLONO)
+                            subSQL_Parameter(cmd, "SIZENO", .intSIZENO)
+                            subSQL_Parameter(cmd, "KISETU", .intKISETU)
+                            subSQL_Parameter(cmd, "COLOR", .strCOLONAME)
+                            subSQL_Parameter(cmd, "SSIZE", .strSIZENAME)
+                            subSQL_Parameter(cmd, "TAGFLAG", .intTAG_Flag)
+                            subSQL_Parameter(cmd, "LABELNO", .intLABELNO)
+                            subSQL_Parameter(cmd, "BUMONNM", .strBumonNm)
+                            subSQL_Parameter(cmd, "KISETUNM", .strKISETUNM)
+                            subSQL_Parameter(cmd, "HINKUBNNM", .strHINKUBNNM)
+                            subSQL_Parameter(cmd, "TAGKOSU", .decTAGKOSU)
+                            subSQL_Parameter(cmd, "TAGTEIKA", .decTAGTEIKA)
+                            subSQL_Parameter(cmd, "NM", .strNAME)
                             cmd.ExecuteNonQuery()
                         End Using
                     End With
@@ -115,24 +115,12 @@ Namespace clsHACY
 
         ' 伝票キーの条件を持つコマンド
         Private Function FncKeyCommand(ByVal strSQL As String, ByVal trnMate As OracleTransaction) As OracleCommand
-            Dim cmd As OracleCommand = mcnnMate.CreateCommand()
-            cmd.CommandText = strSQL
+            Dim cmd As OracleCommand = fncSQL_Command(mcnnMate, strSQL, "KAISYA", mudtKey.intKAISYA, "SDATE", mudtKey.intS_DATE,
+                "TENPO", mudtKey.intTENPO, "KUBN", mudtKey.intKUBN, "SIIRE", mudtKey.intSIIRE, "DENP", mudtKey.intDENP)
             cmd.Transaction = trnMate
-            SubParameter(cmd, "KAISYA", mudtKey.intKAISYA)
-            SubParameter(cmd, "SDATE", mudtKey.intS_DATE)
-            SubParameter(cmd, "TENPO", mudtKey.intTENPO)
-            SubParameter(cmd, "KUBN", mudtKey.intKUBN)
-            SubParameter(cmd, "SIIRE", mudtKey.intSIIRE)
-            SubParameter(cmd, "DENP", mudtKey.intDENP)
             Return cmd
         End Function
 
-        Private Sub SubParameter(ByVal cmd As OracleCommand, ByVal strName As String, ByVal objValue As Object)
-            Dim param As OracleParameter = cmd.CreateParameter()
-            param.ParameterName = strName
-            param.Value = objValue
-            cmd.Parameters.Add(param)
-        End Sub
 
         Public Structure Data_M
             Public decDKIN As Decimal

@@ -85,16 +85,16 @@ Namespace frmMASTER_GET
         ''' <summary>strSQL (コード, 名称 の2列、:KAISYA で会社を受ける) にコード範囲と並びを付けて一覧に入れる。</summary>
         Private Sub subList_Set(ByVal strSQL As String)
             Using cmd As OracleCommand = mcnnMate.CreateCommand()
-                subParameter_Add(cmd, "KAISYA", mintInKaisya, OracleDbType.Int32)
+                subSQL_Parameter(cmd, "KAISYA", mintInKaisya)
                 If mblnInCond1_Flag = True Then
                     strSQL &= " AND CD BETWEEN :FROM1 AND :TO1"
-                    subParameter_Add(cmd, "FROM1", mlngInCond1_From, OracleDbType.Int64)
-                    subParameter_Add(cmd, "TO1", mlngInCond1_To, OracleDbType.Int64)
+                    subSQL_Parameter(cmd, "FROM1", mlngInCond1_From)
+                    subSQL_Parameter(cmd, "TO1", mlngInCond1_To)
                 End If
                 If mblnInCond2_Flag = True Then
                     strSQL &= " AND CD BETWEEN :FROM2 AND :TO2"
-                    subParameter_Add(cmd, "FROM2", mlngInCond2_From, OracleDbType.Int64)
-                    subParameter_Add(cmd, "TO2", mlngInCond2_To, OracleDbType.Int64)
+                    subSQL_Parameter(cmd, "FROM2", mlngInCond2_From)
+                    subSQL_Parameter(cmd, "TO2", mlngInCond2_To)
                 End If
                 cmd.CommandText = strSQL & " ORDER BY CD"
                 Using rdr As OracleDataReader = cmd.ExecuteReader()
@@ -108,13 +108,6 @@ Namespace frmMASTER_GET
             End Using
         End Sub
 
-        Private Sub subParameter_Add(cmd As OracleCommand, strName As String, objValue As Object, typ As OracleDbType)
-            Dim prm As OracleParameter = cmd.CreateParameter()
-            prm.ParameterName = strName
-            prm.OracleDbType = typ
-            prm.Value = objValue
-            cmd.Parameters.Add(prm)
-        End Sub
 
         Private Sub subSelect()
             If lvwList.SelectedItems.Count = 0 Then Exit Sub
