@@ -529,6 +529,10 @@ Public Class mFrmH0291HO
             Case C_終了
                 Me.Close()
             Case C_中止
+                ' 読込件数を戻す: エラー出力と F5-F8 は中止の後に読んだものだけに従う
+                H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co = 0 : H1280MTA.ModH1280MTA_Main.gintOK_Co = 0 : H1280MTA.ModH1280MTA_Main.gintNG_Co = 0
+                H0291MT.ModH0291MT_Main.gstrCSV_File_Co = 0 : H0291MT.ModH0291MT_Main.gintOK_Co = 0 : H0291MT.ModH0291MT_Main.gintNG_Co = 0
+                gstrCSV_File_Co = 0 : gintOK_Co = 0 : gintNG_Co = 0
                 sub画面初期化()
             Case C_表示
                 gintPrintType = 1
@@ -550,6 +554,8 @@ Public Class mFrmH0291HO
                 MateMessageBox.Show(AddressOf ReadSyohnCsv)
                 SyohnResultPanel.OkCount = H1280MTA.ModH1280MTA_Main.gintOK_Co
                 SyohnResultPanel.NgCount = H1280MTA.ModH1280MTA_Main.gintNG_Co
+                SyohnResultPanel.SyoriCount = 0
+                SyohnResultPanel.TourokuCount = 0
                 SwitchPrintButton()
                 Fkey(10) = H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co > 0
                 If Fkey(10) Then Fkey(3) = True
@@ -573,6 +579,10 @@ Public Class mFrmH0291HO
                 HacyuResultPanel.NgCount = H0291MT.ModH0291MT_Main.gintNG_Co
                 HaibnResultPanel.OkCount = gintOK_Co
                 HaibnResultPanel.NgCount = gintNG_Co
+                HacyuResultPanel.SyoriCount = 0
+                HacyuResultPanel.TourokuCount = 0
+                HaibnResultPanel.SyoriCount = 0
+                HaibnResultPanel.TourokuCount = 0
                 SwitchPrintButton()
                 Fkey(12) = H0291MT.ModH0291MT_Main.gstrCSV_File_Co + gstrCSV_File_Co > 0
                 If Fkey(12) Then Fkey(3) = True

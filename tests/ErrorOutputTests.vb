@@ -39,7 +39,7 @@ Public Class ErrorOutputTests
         gintNG_Co = 1
     End Sub
 
-    Private Shared Function fncCreateReport() As GrapeCity.ActiveReports.SectionReport
+    Friend Shared Function fncCreateReport() As GrapeCity.ActiveReports.SectionReport
         Dim mi = GetType(mFrmRptPrint).GetMethod("CreateReport", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Using frm As New mFrmRptPrint
             Return DirectCast(mi.Invoke(frm, Nothing), GrapeCity.ActiveReports.SectionReport)

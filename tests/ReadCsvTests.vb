@@ -132,10 +132,22 @@ Public Class ReadCsvTests
         Assert.Contains(MasterErrorMessage("商品", JAN2), gudtHAIBN(3).mstrErr)
         Assert.Contains(MasterErrorMessage("店舗", 9), gudtHAIBN(4).mstrErr)
         Assert.True(mFrm.CntFP.mcntFPintF_FUNC(C_発配実行))
+    End Sub
 
-        ' F3 drops what was read: the keys are back to their first state.
+    <Fact>
+    Public Sub F3DropsWhatWasReadSoTheErrorOutputsFollowOnlyTheNextRead()
+        sub書込("HACYU20261215000001.CSV", "発注", "20261215,2,1,20,100," & JAN1 & ",3,500,980")
+        sub書込("HAIBN20261215000001.CSV", "配分", "10," & JAN2 & ",1,8,HB,3,2,5,4,4,1")
+        subキー(C_発配読込)
+        Assert.True(mFrm.CntFP.mcntFPintF_FUNC(C_表示))
+
         subキー(C_中止)
         Assert.False(mFrm.CntFP.mcntFPintF_FUNC(C_発配実行))
+        sub書込("SYOHN20261215000001.CSV", "商品,部門", fnc商品行(JAN1, "5"))
+        subキー(C_商品読込)
+
+        Assert.True(mFrm.CntFP.mcntFPintF_FUNC(C_商品実行))
         Assert.False(mFrm.CntFP.mcntFPintF_FUNC(C_表示))
+        Assert.Null(ErrorOutputTests.fncCreateReport())
     End Sub
 End Class
