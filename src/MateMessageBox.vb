@@ -21,14 +21,20 @@ Public Class MateMessageBox
         form.Text = caption
         form.Label1.Text = text
 
-        ' Close is posted back to the calling UI thread, so it runs only once ShowDialog is
-        ' pumping messages, even if the action ends first. It also runs when the action throws,
-        ' and that exception does not reach the caller.
-        Task.Run(action).ContinueWith(Sub(t)
-                                          form.Close()
-                                      End Sub, TaskScheduler.FromCurrentSynchronizationContext())
+        ' Setting DialogResult closes the form. It is posted back to the calling UI thread, so it
+        ' runs only once ShowDialog is pumping messages, even if the action ends first. It also
+        ' runs when the action throws. Unlike Close, it also ends ShowDialog when a message box
+        ' that the work posted was open at that moment.
+        Dim actionTask As Task = Task.Run(action)
+        actionTask.ContinueWith(Sub(t)
+                                    form.DialogResult = DialogResult.OK
+                                End Sub, TaskScheduler.FromCurrentSynchronizationContext())
 
         form.ShowDialog()
+        form.Dispose()
+
+        ' Wait rethrows a failure of action, wrapped in an AggregateException.
+        actionTask.Wait()
     End Sub
 
     Public Shared Function Show(func As Func(Of Boolean)) As Boolean
@@ -48,10 +54,11 @@ Public Class MateMessageBox
 
         Dim funcTask As Task(Of Boolean) = Task.Run(func)
         funcTask.ContinueWith(Sub(t)
-                                  form.Close()
+                                  form.DialogResult = DialogResult.OK
                               End Sub, TaskScheduler.FromCurrentSynchronizationContext())
 
         form.ShowDialog()
+        form.Dispose()
 
         ' Result rethrows a failure of func, wrapped in an AggregateException.
         Return funcTask.Result

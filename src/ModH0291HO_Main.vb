@@ -320,9 +320,8 @@ Module ModH0291HO_Main
             ' head and underscore from its start leaves only the stamp, whatever separator the
             ' folder path uses.
             strDATE = Mid(Path.GetFileNameWithoutExtension(strFile), Len(strFileHead & "_") + 1)
-            ' Option Strict is Off, so the stamp text is converted to Integer implicitly. The text
-            ' between the head and ".csv" must be a plain number for this step to succeed.
-            intDATE = strDATE
+            ' A file whose text between the head and ".csv" is not a plain number is left alone.
+            If Not Integer.TryParse(strDATE, intDATE) Then Continue For
             ' The comparison is a strict less-than on yyyyMMdd integers, whose numeric order
             ' matches date order. With intFlag 30, a file stamped exactly 30 days back is kept and
             ' older ones are deleted.
@@ -401,6 +400,8 @@ Module ModH0291HO_Main
                 Exit For
             End If
         Next intPosi
+        ' Not even the first character fits.
+        If intLen > intWidth Then strKEEP = ""
         fncTrimByteSize = strKEEP
     End Function
 

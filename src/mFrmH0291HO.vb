@@ -525,106 +525,112 @@ Public Class mFrmH0291HO
     ''' Fキー処理。intI is the slot of the pressed key, 1 to 24 (13 to 24 with Shift).
     ''' </summary>
     Private Sub CntFP_cntFkey_Down(ByVal intI As Integer)
-        Select Case intI
-            Case C_終了
-                Me.Close()
-            Case C_中止
-                ' 読込件数を戻す: エラー出力と F5-F8 は中止の後に読んだものだけに従う
-                H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co = 0 : H1280MTA.ModH1280MTA_Main.gintOK_Co = 0 : H1280MTA.ModH1280MTA_Main.gintNG_Co = 0
-                H0291MT.ModH0291MT_Main.gstrCSV_File_Co = 0 : H0291MT.ModH0291MT_Main.gintOK_Co = 0 : H0291MT.ModH0291MT_Main.gintNG_Co = 0
-                gstrCSV_File_Co = 0 : gintOK_Co = 0 : gintNG_Co = 0
-                sub画面初期化()
-            Case C_表示
-                gintPrintType = 1
-                Dim frmRptPrint As New mFrmRptPrint
-                frmRptPrint.ShowDialog()
-            Case C_印字
-                gintPrintType = 2
-                Dim frmRptPrint As New mFrmRptPrint
-                frmRptPrint.ShowDialog()
-            Case C_ＰＤＦ
-                If subPDFFile_Out() = 0 Then
-                    gintPrintType = 3
+        Try
+            Select Case intI
+                Case C_終了
+                    Me.Close()
+                Case C_中止
+                    ' 読込件数を戻す: エラー出力と F5-F8 は中止の後に読んだものだけに従う
+                    H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co = 0 : H1280MTA.ModH1280MTA_Main.gintOK_Co = 0 : H1280MTA.ModH1280MTA_Main.gintNG_Co = 0
+                    H0291MT.ModH0291MT_Main.gstrCSV_File_Co = 0 : H0291MT.ModH0291MT_Main.gintOK_Co = 0 : H0291MT.ModH0291MT_Main.gintNG_Co = 0
+                    gstrCSV_File_Co = 0 : gintOK_Co = 0 : gintNG_Co = 0
+                    sub画面初期化()
+                Case C_表示
+                    gintPrintType = 1
                     Dim frmRptPrint As New mFrmRptPrint
                     frmRptPrint.ShowDialog()
-                End If
-            Case C_ＣＳＶ
-                subＣＳＶ書出処理()
-            Case C_商品読込
-                MateMessageBox.Show(AddressOf ReadSyohnCsv)
-                SyohnResultPanel.OkCount = H1280MTA.ModH1280MTA_Main.gintOK_Co
-                SyohnResultPanel.NgCount = H1280MTA.ModH1280MTA_Main.gintNG_Co
-                SyohnResultPanel.SyoriCount = 0
-                SyohnResultPanel.TourokuCount = 0
-                SwitchPrintButton()
-                Fkey(10) = H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co > 0
-                If Fkey(10) Then Fkey(3) = True
-                subFkey_Function()
-            Case C_商品実行
-                ' 処理 is the rows without errors, 登録 the rows the run stamped as written to the
-                ' product master. gintTouroku_ICo/_UCo are not used: the order step (items 106 to
-                ' 110) sets both back to 0. The NG note shows once the NG log exists.
-                If MateMessageBox.Show(AddressOf mH1280MTA.sub実行処理) Then
-                    Fnc実行後処理_SYOHN(ReadedSyohnFileList)
-                    SyohnResultPanel.SyoriCount = H1280MTA.ModH1280MTA_Main.gintYukouMax
-                    SyohnResultPanel.TourokuCount = H1280MTA.ModH1280MTA_Main.gudtSYOHN.Count(Function(udt) udt.mintSyoriDate <> 0)
-                    SyohnResultPanel.NgFilePath = H1280MTA.ModH1280MTA_Main.gstrNGFile
-                End If
-                Fkey(10) = False
-                subFkey_Function()
-            Case C_発配読込
-                MateMessageBox.Show(AddressOf ReadHacyuCsv)
-                MateMessageBox.Show(AddressOf ReadHaibnCsv)
-                HacyuResultPanel.OkCount = H0291MT.ModH0291MT_Main.gintOK_Co
-                HacyuResultPanel.NgCount = H0291MT.ModH0291MT_Main.gintNG_Co
-                HaibnResultPanel.OkCount = gintOK_Co
-                HaibnResultPanel.NgCount = gintNG_Co
-                HacyuResultPanel.SyoriCount = 0
-                HacyuResultPanel.TourokuCount = 0
-                HaibnResultPanel.SyoriCount = 0
-                HaibnResultPanel.TourokuCount = 0
-                SwitchPrintButton()
-                Fkey(12) = H0291MT.ModH0291MT_Main.gstrCSV_File_Co + gstrCSV_File_Co > 0
-                If Fkey(12) Then Fkey(3) = True
-                subFkey_Function()
-            Case C_発配実行
-                ' 発注と配分はそれぞれ別に書き込む。失敗した種類はログもファイル移動もしない:
-                ' 配分は全行ロールバック済み、発注は失敗した伝票から後が書けていないため、ファイルを
-                ' 残して読み直し・再実行できるようにする(発注伝票は上書きなので二重にならない)。
-                Dim blnHACYU As Boolean = MateMessageBox.Show(AddressOf mH0921MT.Fnc実行処理)
-                Dim blnHAIBN As Boolean = MateMessageBox.Show(AddressOf Fnc実行処理)
-                If blnHACYU Then
-                    Fnc実行後処理_HACYU(ReadedHacyuFileList)
-                End If
-                If blnHAIBN Then
-                    Fnc実行後処理_HAIBN(ReadedHaibnFileList)
-                End If
-                HacyuResultPanel.SyoriCount = H0291MT.ModH0291MT_Main.gintWrite_Co
-                HacyuResultPanel.TourokuCount = H0291MT.ModH0291MT_Main.gintTouroku_Co
-                HacyuResultPanel.NgFilePath = H0291MT.ModH0291MT_Main.gstrNGFile
-                HaibnResultPanel.SyoriCount = gintWrite_Co
-                HaibnResultPanel.TourokuCount = gintTouroku_Co
-                HaibnResultPanel.NgFilePath = gstrNGFile
-                Fkey(12) = False
-                subFkey_Function()
-            Case C_担当, C_検索
-                subHome_Key_Down(0)
-            Case C_商品定義
-                If mH1280MTA.sub変更() Then
-                    mH1280MTA.subXml_画面定義_Read()
-                    sub画面初期化()
-                End If
-            Case C_発注定義
-                If mH0921MT.sub変更() Then
-                    mH0921MT.subXml_画面定義_Read()
-                    sub画面初期化()
-                End If
-            Case C_配分定義
-                If sub変更() Then
-                    subXml_画面定義_Read()
-                    sub画面初期化()
-                End If
-        End Select
+                Case C_印字
+                    gintPrintType = 2
+                    Dim frmRptPrint As New mFrmRptPrint
+                    frmRptPrint.ShowDialog()
+                Case C_ＰＤＦ
+                    If subPDFFile_Out() = 0 Then
+                        gintPrintType = 3
+                        Dim frmRptPrint As New mFrmRptPrint
+                        frmRptPrint.ShowDialog()
+                    End If
+                Case C_ＣＳＶ
+                    subＣＳＶ書出処理()
+                Case C_商品読込
+                    MateMessageBox.Show(AddressOf ReadSyohnCsv)
+                    SyohnResultPanel.OkCount = H1280MTA.ModH1280MTA_Main.gintOK_Co
+                    SyohnResultPanel.NgCount = H1280MTA.ModH1280MTA_Main.gintNG_Co
+                    SyohnResultPanel.SyoriCount = 0
+                    SyohnResultPanel.TourokuCount = 0
+                    SwitchPrintButton()
+                    Fkey(10) = H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co > 0
+                    If Fkey(10) Then Fkey(3) = True
+                    subFkey_Function()
+                Case C_商品実行
+                    ' 処理 is the rows without errors, 登録 the rows the run stamped as written to the
+                    ' product master. gintTouroku_ICo/_UCo are not used: the order step (items 106 to
+                    ' 110) sets both back to 0. The NG note shows once the NG log exists.
+                    If MateMessageBox.Show(AddressOf mH1280MTA.sub実行処理) Then
+                        Fnc実行後処理_SYOHN(ReadedSyohnFileList)
+                        SyohnResultPanel.SyoriCount = H1280MTA.ModH1280MTA_Main.gintYukouMax
+                        SyohnResultPanel.TourokuCount = H1280MTA.ModH1280MTA_Main.gudtSYOHN.Count(Function(udt) udt.mintSyoriDate <> 0)
+                        SyohnResultPanel.NgFilePath = H1280MTA.ModH1280MTA_Main.gstrNGFile
+                    End If
+                    Fkey(10) = False
+                    subFkey_Function()
+                Case C_発配読込
+                    MateMessageBox.Show(AddressOf ReadHacyuCsv)
+                    MateMessageBox.Show(AddressOf ReadHaibnCsv)
+                    HacyuResultPanel.OkCount = H0291MT.ModH0291MT_Main.gintOK_Co
+                    HacyuResultPanel.NgCount = H0291MT.ModH0291MT_Main.gintNG_Co
+                    HaibnResultPanel.OkCount = gintOK_Co
+                    HaibnResultPanel.NgCount = gintNG_Co
+                    HacyuResultPanel.SyoriCount = 0
+                    HacyuResultPanel.TourokuCount = 0
+                    HaibnResultPanel.SyoriCount = 0
+                    HaibnResultPanel.TourokuCount = 0
+                    SwitchPrintButton()
+                    Fkey(12) = H0291MT.ModH0291MT_Main.gstrCSV_File_Co + gstrCSV_File_Co > 0
+                    If Fkey(12) Then Fkey(3) = True
+                    subFkey_Function()
+                Case C_発配実行
+                    ' 発注と配分はそれぞれ別に書き込む。失敗した種類はログもファイル移動もしない:
+                    ' 配分は全行ロールバック済み、発注は失敗した伝票から後が書けていないため、ファイルを
+                    ' 残して読み直し・再実行できるようにする(発注伝票は上書きなので二重にならない)。
+                    Dim blnHACYU As Boolean = MateMessageBox.Show(AddressOf mH0921MT.Fnc実行処理)
+                    Dim blnHAIBN As Boolean = MateMessageBox.Show(AddressOf Fnc実行処理)
+                    If blnHACYU Then
+                        Fnc実行後処理_HACYU(ReadedHacyuFileList)
+                    End If
+                    If blnHAIBN Then
+                        Fnc実行後処理_HAIBN(ReadedHaibnFileList)
+                    End If
+                    HacyuResultPanel.SyoriCount = H0291MT.ModH0291MT_Main.gintWrite_Co
+                    HacyuResultPanel.TourokuCount = H0291MT.ModH0291MT_Main.gintTouroku_Co
+                    HacyuResultPanel.NgFilePath = H0291MT.ModH0291MT_Main.gstrNGFile
+                    HaibnResultPanel.SyoriCount = gintWrite_Co
+                    HaibnResultPanel.TourokuCount = gintTouroku_Co
+                    HaibnResultPanel.NgFilePath = gstrNGFile
+                    Fkey(12) = False
+                    subFkey_Function()
+                Case C_担当, C_検索
+                    subHome_Key_Down(0)
+                Case C_商品定義
+                    If mH1280MTA.sub変更() Then
+                        mH1280MTA.subXml_画面定義_Read()
+                        sub画面初期化()
+                    End If
+                Case C_発注定義
+                    If mH0921MT.sub変更() Then
+                        mH0921MT.subXml_画面定義_Read()
+                        sub画面初期化()
+                    End If
+                Case C_配分定義
+                    If sub変更() Then
+                        subXml_画面定義_Read()
+                        sub画面初期化()
+                    End If
+            End Select
+        Catch ex As AggregateException
+            ' A read or run in MateMessageBox failed: it is shown and logged, and the key goes no
+            ' further, so the panels and keys keep what they showed before it.
+            FooterMessageChangedHandler(ex.InnerException.Message, True)
+        End Try
     End Sub
     ''' <summary>
     ''' Handlers may run on a worker thread. Post queues the update on the UI thread without
@@ -689,6 +695,7 @@ Public Class mFrmH0291HO
         frmsub変更.ShowDialog()
 
         sub変更 = frmsub変更.gblnSetFlag
+        frmsub変更.Dispose()
     End Function
 
     Private Sub ReadSyohnCsv()
@@ -1861,8 +1868,8 @@ Public Class mFrmH0291HO
 
     ''' <summary>
     ''' Clear, then Load with OverwriteChanges. Because the key columns are defined first, rows with
-    ''' the same key overwrite one another instead of being duplicated. On failure the SQL is logged
-    ''' and False is returned.
+    ''' the same key overwrite one another instead of being duplicated. On failure the SQL and the
+    ''' exception are logged and False is returned.
     ''' </summary>
     Private Function FncSQL_Read_Exec_Table(ByVal strSQL As String, ByRef dtbTable As DataTable) As Boolean
         FncSQL_Read_Exec_Table = True
@@ -1880,11 +1887,11 @@ Public Class mFrmH0291HO
             FncSQL_Read_Exec_Table = True
 
         Catch ex As Exception
-            gobjCommDB.psbログ出力ERR(gstrPGMID, strSQL)
+            gobjCommDB.psbログ出力ERR(gstrPGMID, strSQL, ex)
             FncSQL_Read_Exec_Table = False
         End Try
 
-        mdrdMate.Close()
+        If mdrdMate IsNot Nothing Then mdrdMate.Close()
 
     End Function
 

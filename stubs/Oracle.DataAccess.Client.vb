@@ -132,6 +132,12 @@ Namespace Oracle.DataAccess.Client
         Public Overrides Sub Rollback()
             mtrn.Rollback()
         End Sub
+
+        ' Ends the transaction: one that is neither committed nor rolled back is rolled back.
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then mtrn.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
     End Class
 
     Public Class OracleParameter

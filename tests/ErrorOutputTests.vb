@@ -95,6 +95,8 @@ Public Class ErrorOutputTests
 
             Assert.Equal(9, csvs.Count)
             Assert.Equal("商品取込(H0291HO)" & vbCrLf, csvs(0))
+            ' The headings stand over their columns; the error text starts one column after the name.
+            Assert.Equal("ファイル名,ライン,店舗,商品,商品名称,エラー内容,", csvs(1))
             Assert.Equal("SYOHN_1.csv,2,12,4901234567894,鉛筆, ,部門マスタに存在しません(34),", csvs(2))
             Assert.Equal("HACYU_1.csv,1,20240105,3,77,500,1,4900000000017,,発注日は無効な日付です,店舗マスタに存在しません(3),", csvs(5))
             Assert.Equal("配分取込(H0291HO)" & vbCrLf, csvs(6))

@@ -53,6 +53,14 @@ Public Class HacyuWriteTests
     End Sub
 
     <Fact>
+    Public Sub 発注実行_途中の伝票が書けなければ最後の伝票が書けてもFalse()
+        ' Slip 300's quantity does not fit HACYU_M.KOSU: its write fails when slip 301 begins.
+        Set発注({300, 1, 4921L, 10000000000000D}, {301, 1, 4922L, 1D})
+
+        Assert.False(New H0291MT.mFrmH0291MT().Fnc実行処理())
+    End Sub
+
+    <Fact>
     Public Sub 発注実行_同じデータの再実行は伝票を置き換える()
         Set発注({200, 1, 4911L, 1D}, {200, 2, 4912L, 2D}, {201, 1, 4913L, 3D})
         Assert.True(New H0291MT.mFrmH0291MT().Fnc実行処理())

@@ -101,6 +101,11 @@ Public Class ReadCsvTests
         Assert.Contains(FormatErrorMessage(20), H1280MTA.ModH1280MTA_Main.gudtSYOHN(5).mstrErr)
         Assert.True(mFrm.CntFP.mcntFPintF_FUNC(C_商品実行))
         Assert.True(mFrm.CntFP.mcntFPintF_FUNC(C_表示))
+
+        ' An import folder that is not there: F9's read fails, and the failure reaches its caller.
+        gstrReadDirectory = Path.Combine(mstrDir, "NONE")
+        Dim subRead = GetType(mFrmH0291HO).GetMethod("ReadSyohnCsv", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).CreateDelegate(GetType(Action), mFrm)
+        Assert.Throws(Of AggregateException)(Sub() MateMessageBox.Show(DirectCast(subRead, Action)))
     End Sub
 
     <Fact>

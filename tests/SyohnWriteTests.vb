@@ -121,15 +121,35 @@ Public Class SyohnWriteTests
     End Sub
 
     <Fact>
+    Public Sub 商品実行_途中で例外が出ても書いた行を残さず次の実行は書ける()
+        ' Part numbers are registered (items 9 and 12), but their table has no key yet, so that
+        ' step throws after the products were written.
+        gintHinban_Syori = 1
+        H1280MTA.ModH1280MTA_Main.gudt項目Data(9).intFlag = 1
+        H1280MTA.ModH1280MTA_Main.gudt項目Data(12).intFlag = 1
+        gdtbHinban = New DataTable()
+        Set商品({4901L, "商品A", 100D, 0, 0})
+
+        Assert.ThrowsAny(Of Exception)(Function() frm.sub実行処理())
+        Assert.Equal(0L, TestDb.Exec("SELECT count(*) FROM SYOHN"))
+
+        gintHinban_Syori = 0
+        Assert.True(frm.sub実行処理())
+        Assert.Equal(2L, TestDb.Exec("SELECT count(*) FROM SYOHN"))
+    End Sub
+
+    <Fact>
     Public Sub 開始時_古いOKログだけ消す()
         Dim strFolder = Path.Combine(Path.GetTempPath(), "syohn-ok-logs")
         Directory.CreateDirectory(strFolder)
         File.WriteAllText(Path.Combine(strFolder, "OK_商品File_20000101.csv"), "")
         File.WriteAllText(Path.Combine(strFolder, "OK_商品File_" & Format(Now, "yyyyMMdd") & ".csv"), "")
+        ' A name with more than the date after the head is not a log of this program's.
+        File.WriteAllText(Path.Combine(strFolder, "OK_商品File_20000101_2.csv"), "")
 
         SubOK_FIle_Delete(strFolder, "OK_商品File", CInt(Format(Now, "yyyyMMdd")))
 
-        Assert.Equal({"OK_商品File_" & Format(Now, "yyyyMMdd") & ".csv"}, Directory.GetFiles(strFolder).Select(Function(f) Path.GetFileName(f)).ToArray())
+        Assert.Equal({"OK_商品File_20000101_2.csv", "OK_商品File_" & Format(Now, "yyyyMMdd") & ".csv"}, Directory.GetFiles(strFolder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
     End Sub
 
 End Class

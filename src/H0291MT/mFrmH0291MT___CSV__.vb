@@ -39,6 +39,7 @@ Partial Public Class mFrmH0291MT
 
         mFrmH0291MT_変更.gblnRead_only = True
         mFrmH0291MT_変更.ShowDialog()
+        mFrmH0291MT_変更.Dispose()
 
     End Sub
 
@@ -103,6 +104,7 @@ Partial Public Class mFrmH0291MT
         mFrmH0291MT_変更.ShowDialog()
 
         sub変更 = mFrmH0291MT_変更.gblnSetFlag
+        mFrmH0291MT_変更.Dispose()
 
     End Function
 #End Region
@@ -1548,7 +1550,7 @@ Err_Render:
                 .mintSIIRE = gobjSyohn.mudtSYOHN(0).mintSIIRE
             End If
 
-            If gudt項目Data(8).intFlag = 0 Then
+            If gudt項目Data(9).intFlag = 0 Then
                 .mlngTANTO = gobjSyohn.mudtSYOHN(0).mlngTANTO
             End If
 

@@ -476,51 +476,57 @@ Partial Public Class mFrmH1280MTA
 
         'クラスにトランザクションをセット
         gobjSyohn配列.mtrnOracle = mtrnOracle
+        Try
 
-        RaiseEvent ProgressChanged(1)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
+            RaiseEvent ProgressChanged(1)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
 
-        'メイン処理
-        If Fnc商品MF_Get() = True Then
+            'メイン処理
+            If Fnc商品MF_Get() = True Then
 
-            ' Committing here makes the work-table delete and inserts permanent before any product
-            ' data is written, so they stay in place even when a later step fails. A fresh
-            ' transaction is then opened and handed to gobjSyohn配列 again, so its later calls run
-            ' inside the new one.
-            mtrnOracle.Commit()
-            mtrnOracle = mcnnMate.BeginTransaction
-            gobjSyohn配列.mtrnOracle = mtrnOracle
+                ' Committing here makes the work-table delete and inserts permanent before any product
+                ' data is written, so they stay in place even when a later step fails. A fresh
+                ' transaction is then opened and handed to gobjSyohn配列 again, so its later calls run
+                ' inside the new one.
+                mtrnOracle.Commit()
+                mtrnOracle = mcnnMate.BeginTransaction
+                gobjSyohn配列.mtrnOracle = mtrnOracle
 
-            RaiseEvent ProgressChanged(2)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
+                RaiseEvent ProgressChanged(2)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
 
-            If Fnc商品MF_処理_Insert() = True Then
-                If Fnc商品MF_処理_Update() = True Then
+                If Fnc商品MF_処理_Insert() = True Then
+                    If Fnc商品MF_処理_Update() = True Then
 
-                    RaiseEvent ProgressChanged(1 + gintTenpo_max * 2 + 1)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
+                        RaiseEvent ProgressChanged(1 + gintTenpo_max * 2 + 1)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
 
-                    If Fnc最終仕入_処理() = True Then
+                        If Fnc最終仕入_処理() = True Then
 
-                        RaiseEvent ProgressChanged(1 + gintTenpo_max * 2 + 2)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
+                            RaiseEvent ProgressChanged(1 + gintTenpo_max * 2 + 2)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
 
-                        '商品発注処理
-                        If Fnc品番_処理() = True Then
-                            ' The order steps run only when one of items 106 to 110 is enabled.
-                            ' Otherwise the run succeeds and skips progress values 2n+4 and 2n+5.
-                            If gudt項目Data(106).intFlag = 1 Or gudt項目Data(107).intFlag = 1 Or gudt項目Data(108).intFlag = 1 Or gudt項目Data(109).intFlag = 1 Or gudt項目Data(110).intFlag = 1 Then  '2016/05/19
+                            '商品発注処理
+                            If Fnc品番_処理() = True Then
+                                ' The order steps run only when one of items 106 to 110 is enabled.
+                                ' Otherwise the run succeeds and skips progress values 2n+4 and 2n+5.
+                                If gudt項目Data(106).intFlag = 1 Or gudt項目Data(107).intFlag = 1 Or gudt項目Data(108).intFlag = 1 Or gudt項目Data(109).intFlag = 1 Or gudt項目Data(110).intFlag = 1 Then  '2016/05/19
 
-                                RaiseEvent ProgressChanged(1 + gintTenpo_max * 2 + 3)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
+                                    RaiseEvent ProgressChanged(1 + gintTenpo_max * 2 + 3)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
 
-                                If Fnc商品発注_Insert() = True Then
+                                    If Fnc商品発注_Insert() = True Then
 
-                                    RaiseEvent ProgressChanged(1 + gintTenpo_max * 2 + 4)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
+                                        RaiseEvent ProgressChanged(1 + gintTenpo_max * 2 + 4)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
 
-                                    If Fnc商品発注_Update() = False Then
+                                        If Fnc商品発注_Update() = False Then
+                                            blnNFLG = True
+                                            sub実行処理_Main = False
+                                        End If
+                                    Else
                                         blnNFLG = True
                                         sub実行処理_Main = False
                                     End If
-                                Else
-                                    blnNFLG = True
-                                    sub実行処理_Main = False
                                 End If
+
+                            Else
+                                blnNFLG = True
+                                sub実行処理_Main = False
                             End If
 
                         Else
@@ -532,7 +538,6 @@ Partial Public Class mFrmH1280MTA
                         blnNFLG = True
                         sub実行処理_Main = False
                     End If
-
                 Else
                     blnNFLG = True
                     sub実行処理_Main = False
@@ -541,20 +546,21 @@ Partial Public Class mFrmH1280MTA
                 blnNFLG = True
                 sub実行処理_Main = False
             End If
-        Else
-            blnNFLG = True
-            sub実行処理_Main = False
-        End If
-        ' blnNFLG is set on every failure branch alongside the False result. The second
-        ' transaction is committed only when every step succeeded.
-        If blnNFLG = False Then
-            'スナップショットを終了する
-            mtrnOracle.Commit()
-            RaiseEvent FooterMessageChanged("商品実行処理を終了しました。", False)
-            RaiseEvent ProgressChanged(1 + gintTenpo_max * 2 + 5)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
-        Else
-            RaiseEvent FooterMessageChanged("商品実行処理中にエラーが発生しました。", True)
-        End If
+            ' blnNFLG is set on every failure branch alongside the False result. The second
+            ' transaction is committed only when every step succeeded.
+            If blnNFLG = False Then
+                'スナップショットを終了する
+                mtrnOracle.Commit()
+                RaiseEvent FooterMessageChanged("商品実行処理を終了しました。", False)
+                RaiseEvent ProgressChanged(1 + gintTenpo_max * 2 + 5)  '2014/08/02 (T32348) ProgressBarがMAXにならない修正対応
+            Else
+                RaiseEvent FooterMessageChanged("商品実行処理中にエラーが発生しました。", True)
+            End If
+        Finally
+            ' Ends the transaction: one that was not committed is rolled back, also when a step
+            ' throws, so the next run can begin its own on the same connection.
+            mtrnOracle.Dispose()
+        End Try
 
     End Function
 

@@ -81,6 +81,7 @@ Partial Public Class mFrmH1280MTA
         Frm.gblnRead_only = True
 
         Frm.ShowDialog()
+        Frm.Dispose()
 
     End Sub
     ''' <summary>
@@ -211,6 +212,7 @@ Partial Public Class mFrmH1280MTA
         Frm.gblnRead_only = False
 
         Frm.ShowDialog()
+        Frm.Dispose()
         Return Frm.gblnSetFlag
     End Function
 
@@ -246,7 +248,7 @@ Partial Public Class mFrmH1280MTA
             If gudt項目Data(2).intFlag = 1 Then strWork = strWork & .mstrHeaderNm3 & ","
             If gudt項目Data(8).intFlag = 1 Then strWork = strWork & .mstrHeaderNm4 & ","
 
-            strWork = strWork & .mstrHeaderNm5 & ",,"
+            strWork = strWork & .mstrHeaderNm5 & ","
             strWork = strWork & .mstrHeaderNm6 & ","
             strWork = strWork & .mstrHeaderNm7 & ","
 

@@ -537,9 +537,7 @@ Partial Public Class mFrmH1280MTA
                         .mstrErr = .mstrErr & "," & InvalidErrorMessage(strItem, .mintHKUBN)
                     End If
                 Case 107  '発注中ロット
-                    ' CInt rounds a fractional lot before it is stored in the decimal field. It
-                    ' uses banker's rounding, so "2.5" becomes 2 and "3.5" becomes 4.
-                    .mdecHALOT = CInt(Trim(strData))
+                    .mdecHALOT = CDec(Trim(strData))
                 Case 108      '発注中発注日
                     .mintHATDATE = CInt(Trim(strData))
                     If intCheck = 1 Then
