@@ -40,7 +40,7 @@ Module ModH0291HO_Main
     Public gintIni端末 As Integer
     Public gstrIni端末名称 As String
     Public glngIni担当者 As Long
-    Public gintInt複数起動 As Integer
+    Public gintIni複数起動 As Integer
     Public gstrIniオラクル As String
     Public gstrIniCSV_READ_PATH As String
     Public gstrIniCSV_READ_PATHLast As String
@@ -266,7 +266,7 @@ Module ModH0291HO_Main
     'コマンドボタン
     Public gudtCommandData(5) As Command項目
     Public Structure Command項目
-        Dim mstrConnand As String
+        Dim mstrCommand As String
     End Structure
     ''' <summary>
     ''' Each of the three modules keeps its cleanup setting in slot 202 of its own gudt項目Data.
@@ -383,7 +383,7 @@ Module ModH0291HO_Main
     ''' Because it cuts by characters, a double-byte character is never split. For example, "あいう" is
     ''' 6 bytes, so with width 5 the result is "あい" at 4 bytes.
     ''' </summary>
-    Public Function fncTrimByteSize(strSorce As String, intWidth As Integer) As String
+    Public Function fncTrimByteSize(strSource As String, intWidth As Integer) As String
         Dim intPosi As Integer
         Dim intData As Integer
         Dim strKEEP As String
@@ -391,10 +391,10 @@ Module ModH0291HO_Main
 
         ' Concatenating with "" turns Nothing into an empty string. Empty or Nothing input skips
         ' the loop and returns "".
-        strKEEP = "" & strSorce
+        strKEEP = "" & strSource
         intData = strKEEP.Length
         For intPosi = intData To 1 Step -1
-            strKEEP = strSorce.Substring(0, intPosi)
+            strKEEP = strSource.Substring(0, intPosi)
             intLen = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(strKEEP)
             If intLen <= intWidth Then
                 Exit For
@@ -676,7 +676,7 @@ Module ModH0291HO_Main
     Public gintMax_SITZTcolam As Integer
 
     Public gstrCSV_File_Name As String
-    Public gstrCSV_File_Co As Integer
+    Public gintCSV_File_Co As Integer
 
     Public gintOK_Co As Integer
     Public gintOKNG_Co As Integer

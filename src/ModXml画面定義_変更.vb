@@ -9,7 +9,7 @@ Module ModXml画面定義_変更
     Private mShift_JIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
 
     ''' <summary>
-    ''' The running main form. It holds the sub-forms mH1280MTA and mH0921MT; each form sets its
+    ''' The running main form. It holds the sub-forms mH1280MTA and mH0291MT; each form sets its
     ''' own mstrXml画面定義_File in subXml_画面定義_Read.
     ''' </summary>
     Public Function fnc主画面() As mFrmH0291HO

@@ -21,7 +21,7 @@ Public Class mFrmH0291HO
 
     'サブフォーム
     Public mH1280MTA As H0291HO.H1280MTA.mFrmH1280MTA = New H0291HO.H1280MTA.mFrmH1280MTA()
-    Public mH0921MT As H0291HO.H0291MT.mFrmH0291MT = New H0291HO.H0291MT.mFrmH0291MT()
+    Public mH0291MT As H0291HO.H0291MT.mFrmH0291MT = New H0291HO.H0291MT.mFrmH0291MT()
 
     '''<summary>処理開始イベント</summary>
     Public Event ProgressInitialize(ByVal Maximum As Integer)
@@ -164,7 +164,7 @@ Public Class mFrmH0291HO
         gintIni端末 = gobjCommDB.Xml初期設定.Xml端末
         gstrIni端末名称 = gobjCommDB.Xml初期設定.Xml端末名称
         glngIni担当者 = gobjCommDB.Xml初期設定.Xml担当者
-        gintInt複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
+        gintIni複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
         gstrIniオラクル = gobjCommDB.Xml初期設定.Xmlオラクル
         gstrIniCSV_READ_PATH = gobjCommDB.Xml初期設定.XmlCSV_READ_PATH
         gstrIniCSV_READ_PATHLast = gobjCommDB.Xml初期設定.XmlCSV_READ_PATHLast
@@ -325,9 +325,9 @@ Public Class mFrmH0291HO
         AddHandler mH1280MTA.ProgressChanged, New H1280MTA.mFrmH1280MTA.ProgressChangedEventHandler(AddressOf ProgressChangedHandler)
         AddHandler mH1280MTA.FooterMessageChanged, New H1280MTA.mFrmH1280MTA.FooterMessageChangedEventHandler(AddressOf FooterMessageChangedHandler)
 
-        AddHandler mH0921MT.ProgressInitialize, New H0291MT.mFrmH0291MT.ProgressInitializeEventHandler(AddressOf ProgressInitializeHandler)
-        AddHandler mH0921MT.ProgressChanged, New H0291MT.mFrmH0291MT.ProgressChangedEventHandler(AddressOf ProgressChangedHandler)
-        AddHandler mH0921MT.FooterMessageChanged, New H0291MT.mFrmH0291MT.FooterMessageChangedEventHandler(AddressOf FooterMessageChangedHandler)
+        AddHandler mH0291MT.ProgressInitialize, New H0291MT.mFrmH0291MT.ProgressInitializeEventHandler(AddressOf ProgressInitializeHandler)
+        AddHandler mH0291MT.ProgressChanged, New H0291MT.mFrmH0291MT.ProgressChangedEventHandler(AddressOf ProgressChangedHandler)
+        AddHandler mH0291MT.FooterMessageChanged, New H0291MT.mFrmH0291MT.FooterMessageChangedEventHandler(AddressOf FooterMessageChangedHandler)
 
         AddHandler ProgressInitialize, New ProgressInitializeEventHandler(AddressOf ProgressInitializeHandler)
         AddHandler ProgressChanged, New ProgressChangedEventHandler(AddressOf ProgressChangedHandler)
@@ -350,7 +350,7 @@ Public Class mFrmH0291HO
         ' The sub module definitions must be loaded before sub画面初期化 copies their prefixes, NG
         ' paths and line flags onto the result panels.
         mH1280MTA.subXml_画面定義_Read()
-        mH0921MT.subXml_画面定義_Read()
+        mH0291MT.subXml_画面定義_Read()
 
 
         CntHP.mcntHP_Init()
@@ -531,9 +531,9 @@ Public Class mFrmH0291HO
                     Me.Close()
                 Case C_中止
                     ' 読込件数を戻す: エラー出力と F5-F8 は中止の後に読んだものだけに従う
-                    H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co = 0 : H1280MTA.ModH1280MTA_Main.gintOK_Co = 0 : H1280MTA.ModH1280MTA_Main.gintNG_Co = 0
-                    H0291MT.ModH0291MT_Main.gstrCSV_File_Co = 0 : H0291MT.ModH0291MT_Main.gintOK_Co = 0 : H0291MT.ModH0291MT_Main.gintNG_Co = 0
-                    gstrCSV_File_Co = 0 : gintOK_Co = 0 : gintNG_Co = 0
+                    H1280MTA.ModH1280MTA_Main.gintCSV_File_Co = 0 : H1280MTA.ModH1280MTA_Main.gintOK_Co = 0 : H1280MTA.ModH1280MTA_Main.gintNG_Co = 0
+                    H0291MT.ModH0291MT_Main.gintCSV_File_Co = 0 : H0291MT.ModH0291MT_Main.gintOK_Co = 0 : H0291MT.ModH0291MT_Main.gintNG_Co = 0
+                    gintCSV_File_Co = 0 : gintOK_Co = 0 : gintNG_Co = 0
                     sub画面初期化()
                 Case C_表示
                     gintPrintType = 1
@@ -558,7 +558,7 @@ Public Class mFrmH0291HO
                     SyohnResultPanel.SyoriCount = 0
                     SyohnResultPanel.TourokuCount = 0
                     SwitchPrintButton()
-                    Fkey(10) = H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co > 0
+                    Fkey(10) = H1280MTA.ModH1280MTA_Main.gintCSV_File_Co > 0
                     If Fkey(10) Then Fkey(3) = True
                     subFkey_Function()
                 Case C_商品実行
@@ -585,14 +585,14 @@ Public Class mFrmH0291HO
                     HaibnResultPanel.SyoriCount = 0
                     HaibnResultPanel.TourokuCount = 0
                     SwitchPrintButton()
-                    Fkey(12) = H0291MT.ModH0291MT_Main.gstrCSV_File_Co + gstrCSV_File_Co > 0
+                    Fkey(12) = H0291MT.ModH0291MT_Main.gintCSV_File_Co + gintCSV_File_Co > 0
                     If Fkey(12) Then Fkey(3) = True
                     subFkey_Function()
                 Case C_発配実行
                     ' 発注と配分はそれぞれ別に書き込む。失敗した種類はログもファイル移動もしない:
                     ' 配分は全行ロールバック済み、発注は失敗した伝票から後が書けていないため、ファイルを
                     ' 残して読み直し・再実行できるようにする(発注伝票は上書きなので二重にならない)。
-                    Dim blnHACYU As Boolean = MateMessageBox.Show(AddressOf mH0921MT.Fnc実行処理)
+                    Dim blnHACYU As Boolean = MateMessageBox.Show(AddressOf mH0291MT.Fnc実行処理)
                     Dim blnHAIBN As Boolean = MateMessageBox.Show(AddressOf Fnc実行処理)
                     If blnHACYU Then
                         Fnc実行後処理_HACYU(ReadedHacyuFileList)
@@ -616,8 +616,8 @@ Public Class mFrmH0291HO
                         sub画面初期化()
                     End If
                 Case C_発注定義
-                    If mH0921MT.sub変更() Then
-                        mH0921MT.subXml_画面定義_Read()
+                    If mH0291MT.sub変更() Then
+                        mH0291MT.subXml_画面定義_Read()
                         sub画面初期化()
                     End If
                 Case C_配分定義
@@ -797,7 +797,7 @@ Public Class mFrmH0291HO
                 End Sub), Nothing)
 
                 Using r As New StreamReader(ms, Encoding.Default)
-                    mH0921MT.FncCSV読込処理(r, size)
+                    mH0291MT.FncCSV読込処理(r, size)
                 End Using
             End Using
         End Using
@@ -1030,7 +1030,7 @@ Public Class mFrmH0291HO
                 End If
 
                 If H0291MT.ModH0291MT_Main.gintNG_Co > 0 Then
-                    files.AddRange(mH0921MT.CSV書出())
+                    files.AddRange(mH0291MT.CSV書出())
                     files.Add(String.Empty)
                 End If
 
@@ -1174,7 +1174,7 @@ Public Class mFrmH0291HO
         End While
 
         ' Kept as the row count that Fnc実行処理 loops over.
-        gstrCSV_File_Co = cntCSV_line
+        gintCSV_File_Co = cntCSV_line
         RaiseEvent FooterMessageChanged("配分読込処理を終了しました。", False)
     End Function
 
@@ -1199,8 +1199,8 @@ Public Class mFrmH0291HO
         ' A row with fewer fields than the highest mapped column is marked as a layout error and
         ' none of its fields are parsed. Extra fields beyond that column are ignored.
         If strSyori.Length < gintMax_HACYUcolam Then
-            Call FncFncCSV_Data_Set(intLine, 92, "9")
-            Call FncFncCSV_Data_Set(intLine, 91, FormatErrorMessage(strSyori.Length))
+            Call FncCSV_Data_Set(intLine, 92, "9")
+            Call FncCSV_Data_Set(intLine, 91, FormatErrorMessage(strSyori.Length))
             FncCSV_Data_処理 = False
         Else
             ' For each CSV column, this finds the definitions whose Col equals the 1-based column
@@ -1283,24 +1283,24 @@ Public Class mFrmH0291HO
                     strData = "0"
                 End If
             Else
-                Call FncFncCSV_Data_Set(intLine, 90, "1")
-                Call FncFncCSV_Data_Set(intLine, 91, NullErrorMessage(strITEM))
+                Call FncCSV_Data_Set(intLine, 90, "1")
+                Call FncCSV_Data_Set(intLine, 91, NullErrorMessage(strITEM))
             End If
         ElseIf FncNumeric_check(strData, intNumeric) = True Then
             If FncZero_check(strData, intZero, intNumeric) = True Then
                 If FncByte_check(strData, intByte, intNumeric) = True Then
-                    Call FncFncCSV_Data_Set(intLine, intXml, strData)
+                    Call FncCSV_Data_Set(intLine, intXml, strData)
                 Else
-                    Call FncFncCSV_Data_Set(intLine, 90, "1")
-                    Call FncFncCSV_Data_Set(intLine, 91, ByteErrorMessage(strITEM))
+                    Call FncCSV_Data_Set(intLine, 90, "1")
+                    Call FncCSV_Data_Set(intLine, 91, ByteErrorMessage(strITEM))
                 End If
             Else
-                Call FncFncCSV_Data_Set(intLine, 90, "1")
-                Call FncFncCSV_Data_Set(intLine, 91, ZeroErrorMessage(strITEM))
+                Call FncCSV_Data_Set(intLine, 90, "1")
+                Call FncCSV_Data_Set(intLine, 91, ZeroErrorMessage(strITEM))
             End If
         Else
-            Call FncFncCSV_Data_Set(intLine, 90, "1")
-            Call FncFncCSV_Data_Set(intLine, 91, NumericErrorMessage(strITEM))
+            Call FncCSV_Data_Set(intLine, 90, "1")
+            Call FncCSV_Data_Set(intLine, 91, NumericErrorMessage(strITEM))
         End If
 
     End Function
@@ -1347,11 +1347,11 @@ Public Class mFrmH0291HO
         End If
     End Function
 
-    Private Function FncFncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
+    Private Function FncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
         Dim strITEM As String
         Dim intChk As Integer
 
-        FncFncCSV_Data_Set = True
+        FncCSV_Data_Set = True
 
         strITEM = ""
         intChk = 0
@@ -1659,15 +1659,15 @@ Public Class mFrmH0291HO
             cntSubKey = intI
             Select Case cntSubKey
                 Case 0
-                    gudtCommandData(1).mstrConnand = strData(0)
+                    gudtCommandData(1).mstrCommand = strData(0)
                 Case 1
-                    gudtCommandData(2).mstrConnand = strData(1)
+                    gudtCommandData(2).mstrCommand = strData(1)
                 Case 2
-                    gudtCommandData(3).mstrConnand = strData(2)
+                    gudtCommandData(3).mstrCommand = strData(2)
                 Case 3
-                    gudtCommandData(4).mstrConnand = strData(3)
+                    gudtCommandData(4).mstrCommand = strData(3)
                 Case 4
-                    gudtCommandData(5).mstrConnand = strData(4)
+                    gudtCommandData(5).mstrCommand = strData(4)
             End Select
         Next
     End Sub
@@ -2209,7 +2209,7 @@ Public Class mFrmH0291HO
         Fnc実行処理 = True
 
         ' This is the number of rows read by FncCSV読込処理. Indices 1 to cnt match gudtHAIBN.
-        Dim cnt As Integer = gstrCSV_File_Co
+        Dim cnt As Integer = gintCSV_File_Co
         Dim work_trn As IDbTransaction
         Dim intI As Integer
 

@@ -190,7 +190,7 @@ Public Class mFrmRptPrint
 
 #End Region
 #Region " 画面終了 "
-    Private Sub rptmFrmRptPrint_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub mFrmRptPrint_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         With Me
             With Me
                 .StartPosition = FormStartPosition.CenterScreen

@@ -143,15 +143,15 @@ Namespace Oracle.DataAccess.Client
     Public Class OracleParameter
         Inherits DbParameter
 
-        Private mdbType As OracleDbType = OracleDbType.Varchar2
+        Private mOracleDbType As OracleDbType = OracleDbType.Varchar2
         Private mblnTyped As Boolean
 
         Public Property OracleDbType As OracleDbType
             Get
-                Return mdbType
+                Return mOracleDbType
             End Get
             Set(value As OracleDbType)
-                mdbType = value
+                mOracleDbType = value
                 mblnTyped = True
             End Set
         End Property
@@ -177,7 +177,7 @@ Namespace Oracle.DataAccess.Client
             End If
             Dim param As New NpgsqlParameter(ParameterName.TrimStart(":"c), If(objValue, DBNull.Value))
             If mblnTyped Then
-                Select Case mdbType
+                Select Case mOracleDbType
                     Case OracleDbType.Decimal : param.NpgsqlDbType = NpgsqlDbType.Numeric
                     Case OracleDbType.Int32 : param.NpgsqlDbType = NpgsqlDbType.Integer
                     Case OracleDbType.Int64 : param.NpgsqlDbType = NpgsqlDbType.Bigint

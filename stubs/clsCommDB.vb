@@ -152,12 +152,12 @@ Namespace clsCommDB
         '* メッセージ intFrom～intTo を mstrMsg_1 へ
         '************************************************************************************************
         Public Function FncGET_MSG(intFrom As Integer, intTo As Integer) As Boolean
-            Dim strMsg As New List(Of String)
+            Dim lstMsg As New List(Of String)
             For intNo As Integer = intFrom To intTo
                 If Not mdicMSG.ContainsKey(intNo) Then Return False
-                strMsg.Add(mdicMSG(intNo))
+                lstMsg.Add(mdicMSG(intNo))
             Next
-            mstrMsg_1 = String.Join(vbCrLf, strMsg)
+            mstrMsg_1 = String.Join(vbCrLf, lstMsg)
             Return True
         End Function
 

@@ -116,29 +116,29 @@ Public Class DefinitionDialogTests
     ' sub変更 of the order form hands over every line but Xmlタグ番号; 登録 keeps the file's one.
     <Fact>
     Public Sub 発注定義_登録してもタグ番号の行を失わない()
-        mFrm.mH0921MT.subXml_画面定義_Read()
-        Dim strTag = mFrm.mH0921MT.mXml画面定義.Xmlタグ番号
+        mFrm.mH0291MT.subXml_画面定義_Read()
+        Dim strTag = mFrm.mH0291MT.mXml画面定義.Xmlタグ番号
 
         sub読込フォルダ入力("登録")
-        Assert.True(mFrm.mH0921MT.sub変更())
+        Assert.True(mFrm.mH0291MT.sub変更())
         Assert.Null(mErr)
-        mFrm.mH0921MT.subXml_画面定義_Read()
+        mFrm.mH0291MT.subXml_画面定義_Read()
 
         Assert.Equal(mstrReadDir, H0291MT.ModH0291MT_Main.gudt項目Data(201).strDummy)
         Assert.False(String.IsNullOrEmpty(strTag))
-        Assert.Equal(strTag, mFrm.mH0921MT.mXml画面定義.Xmlタグ番号)
+        Assert.Equal(strTag, mFrm.mH0291MT.mXml画面定義.Xmlタグ番号)
     End Sub
 
     <Fact>
     Public Sub 中止_定義ファイルを変えずFalseを返す()
-        mFrm.mH0921MT.subXml_画面定義_Read()
-        Dim bytBefore = File.ReadAllBytes(mFrm.mH0921MT.mstrXml画面定義_File)
+        mFrm.mH0291MT.subXml_画面定義_Read()
+        Dim bytBefore = File.ReadAllBytes(mFrm.mH0291MT.mstrXml画面定義_File)
 
         sub読込フォルダ入力("中止")
-        Assert.False(mFrm.mH0921MT.sub変更())
+        Assert.False(mFrm.mH0291MT.sub変更())
         Assert.Null(mErr)
 
-        Assert.Equal(bytBefore, File.ReadAllBytes(mFrm.mH0921MT.mstrXml画面定義_File))
+        Assert.Equal(bytBefore, File.ReadAllBytes(mFrm.mH0291MT.mstrXml画面定義_File))
     End Sub
 
     ' sub確認 hands over no definition: the dialog shows the file's lines and cannot save.

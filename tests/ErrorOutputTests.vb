@@ -90,7 +90,7 @@ Public Class ErrorOutputTests
         Using frm As New mFrmH0291HO
             Dim csvs As New List(Of String)
             csvs.AddRange(frm.mH1280MTA.CSV書出())
-            csvs.AddRange(frm.mH0921MT.CSV書出())
+            csvs.AddRange(frm.mH0291MT.CSV書出())
             csvs.AddRange(frm.CSV書出())
 
             Assert.Equal(9, csvs.Count)

@@ -26,7 +26,7 @@ Public Class HacyuWriteTests
                 .mintERR = If(rows(intI - 1).Length > 4, rows(intI - 1)(4), 0)
             End With
         Next
-        H0291MT.ModH0291MT_Main.gstrCSV_File_Co = rows.Length
+        H0291MT.ModH0291MT_Main.gintCSV_File_Co = rows.Length
     End Sub
 
     Private Function 明細(intDENP As Integer) As String

@@ -89,7 +89,7 @@ Public Class ReadCsvTests
 
         subキー(C_商品読込)
 
-        Assert.Equal(5, H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co)
+        Assert.Equal(5, H1280MTA.ModH1280MTA_Main.gintCSV_File_Co)
         Assert.Equal(1, H1280MTA.ModH1280MTA_Main.gintOK_Co)
         Assert.Equal(4, H1280MTA.ModH1280MTA_Main.gintNG_Co)
         Assert.Equal("SYOHN20261215000001.CSV", H1280MTA.ModH1280MTA_Main.gudtSYOHN(1).mstrFileName)
@@ -125,13 +125,13 @@ Public Class ReadCsvTests
 
         subキー(C_発配読込)
 
-        Assert.Equal(4, H0291MT.ModH0291MT_Main.gstrCSV_File_Co)
+        Assert.Equal(4, H0291MT.ModH0291MT_Main.gintCSV_File_Co)
         Assert.Equal(1, H0291MT.ModH0291MT_Main.gintOK_Co)
         Assert.Equal(3, H0291MT.ModH0291MT_Main.gintNG_Co)
         Assert.Contains(MasterErrorMessage("店舗", 2), H0291MT.ModH0291MT_Main.gudtHACYU(2).mstrErr)
         Assert.Contains(NumericErrorMessage("数量"), H0291MT.ModH0291MT_Main.gudtHACYU(3).mstrErr)
         Assert.Contains(FormatErrorMessage(4), H0291MT.ModH0291MT_Main.gudtHACYU(4).mstrErr)
-        Assert.Equal(4, gstrCSV_File_Co)
+        Assert.Equal(4, gintCSV_File_Co)
         Assert.Equal(2, gintOK_Co)
         Assert.Equal(2, gintNG_Co)
         Assert.Contains(MasterErrorMessage("商品", JAN2), gudtHAIBN(3).mstrErr)

@@ -55,7 +55,7 @@ Public Class SyohnWriteTests
                 .mintERR = rows(intI - 1)(4)
             End With
         Next
-        H1280MTA.ModH1280MTA_Main.gstrCSV_File_Co = rows.Length
+        H1280MTA.ModH1280MTA_Main.gintCSV_File_Co = rows.Length
     End Sub
 
     Private Function 値(strSQL As String) As String

@@ -15,7 +15,7 @@ Namespace H0291MT
         Private mgrd定義 As DataGridView
 
         Private Sub FrmH0291MT_変更_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-            mstrXml画面定義_File = fnc主画面().mH0921MT.mstrXml画面定義_File
+            mstrXml画面定義_File = fnc主画面().mH0291MT.mstrXml画面定義_File
             mgrd定義 = fnc画面作成(Me, "発注ＣＳＶ取込　定義変更", mXml画面定義, mstrXml画面定義_File, gblnRead_only, AddressOf sub登録)
         End Sub
 

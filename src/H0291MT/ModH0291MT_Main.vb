@@ -34,7 +34,7 @@ Namespace H0291MT
         Public gstrPrinterNm As String
         Public gudt帳票ヘッダー項目Data(4) As 帳票ヘッダー項目
         Public gintMax_HACYUcolam As Integer
-        Public gstrCSV_File_Co As Integer
+        Public gintCSV_File_Co As Integer
         Public gintOK_Co As Integer
         Public gintERRType As Integer
         Public gintWrite_Co As Integer

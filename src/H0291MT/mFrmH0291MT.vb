@@ -230,7 +230,7 @@ Partial Public Class mFrmH0291MT
         Loop
 
         ' Fnc実行処理 iterates this many entries of gudtHACYU.
-        gstrCSV_File_Co = intLine
+        gintCSV_File_Co = intLine
 
         RaiseEvent FooterMessageChanged("発注読込処理を終了しました。", False)
 
@@ -238,7 +238,7 @@ Partial Public Class mFrmH0291MT
     End Function
     Private Function FncCSV_Data_処理(ByVal strData As String, ByVal intLine As Integer) As Boolean
         Dim bolRetun As Boolean = True
-        Dim lngDataAryH() As String '読み込みデータを配列にする
+        Dim strDataAryH() As String '読み込みデータを配列にする
         Dim intI As Integer
         Dim intXML As Integer
 
@@ -253,15 +253,15 @@ Partial Public Class mFrmH0291MT
         gudtHACYU(intLine).mstrFileName = strDataAry(0)
         gudtHACYU(intLine).mintLinePerFile = strDataAry(1)
         gudtHACYU(intLine).mstrData = strData
-        lngDataAryH = strDataAry.GetRange(2, (strDataAry.Count - 2)).ToArray ''読み込みデータを配列にする（データー部）
+        strDataAryH = strDataAry.GetRange(2, (strDataAry.Count - 2)).ToArray ''読み込みデータを配列にする（データー部）
 
         ' The data part must have exactly gintMax_HACYUcolam fields, which is the highest column
         ' number among the enabled items. With the default layout that is 9, so a line has 11
         ' comma-separated fields, counting the file name and line number. A mismatch marks the
         ' line through item 92 and skips all field checks.
-        If lngDataAryH.Length <> gintMax_HACYUcolam Then   '項目数が一致しない場合
-            Call FncFncCSV_Data_Set(intLine, 92, "9")
-            Call FncFncCSV_Data_Set(intLine, 91, FormatErrorMessage(lngDataAryH.Length))
+        If strDataAryH.Length <> gintMax_HACYUcolam Then   '項目数が一致しない場合
+            Call FncCSV_Data_Set(intLine, 92, "9")
+            Call FncCSV_Data_Set(intLine, 91, FormatErrorMessage(strDataAryH.Length))
             bolRetun = False
             GoTo Err_Render
         End If
@@ -279,7 +279,7 @@ Partial Public Class mFrmH0291MT
                 If gudt項目Data(intXML).intFlag = 1 AndAlso gudt項目Data(intXML).intColam = intI + 1 Then
                     ' Each value is checked with all double quotes removed and surrounding blanks
                     ' trimmed, so "00123" and 00123 read the same.
-                    If Not FncCSV_Data_Check_Main(intLine, intXML, lngDataAryH(intI).Replace("""", "").Trim()) Then
+                    If Not FncCSV_Data_Check_Main(intLine, intXML, strDataAryH(intI).Replace("""", "").Trim()) Then
                         bolRetun = False
                         Exit For
                     End If
@@ -349,8 +349,8 @@ Err_Render:
             Else
                 '   ERRシンボル設定
 
-                Call FncFncCSV_Data_Set(intLine, 90, "1")
-                Call FncFncCSV_Data_Set(intLine, 91, NullErrorMessage(strName))
+                Call FncCSV_Data_Set(intLine, 90, "1")
+                Call FncCSV_Data_Set(intLine, 91, NullErrorMessage(strName))
             End If
         Else
             ''数値(Numeric)チェック
@@ -359,18 +359,18 @@ Err_Render:
                 If FncZero_check(strData, intZero, intNumeric) Then   'OK
                     ''バイト(Byte)チェック
                     If FncByte_check(strData, intByte, intNumeric) Then   'OK
-                        Call FncFncCSV_Data_Set(intLine, intXml, strData)
+                        Call FncCSV_Data_Set(intLine, intXml, strData)
                     Else    '   ERRバイト設定
-                        Call FncFncCSV_Data_Set(intLine, 90, "1")
-                        Call FncFncCSV_Data_Set(intLine, 91, ByteErrorMessage(strName))
+                        Call FncCSV_Data_Set(intLine, 90, "1")
+                        Call FncCSV_Data_Set(intLine, 91, ByteErrorMessage(strName))
                     End If
                 Else    '   ERRシンボル設定
-                    Call FncFncCSV_Data_Set(intLine, 90, "1")
-                    Call FncFncCSV_Data_Set(intLine, 91, ZeroErrorMessage(strName))
+                    Call FncCSV_Data_Set(intLine, 90, "1")
+                    Call FncCSV_Data_Set(intLine, 91, ZeroErrorMessage(strName))
                 End If
             Else    '   ERRシンボル設定
-                Call FncFncCSV_Data_Set(intLine, 90, "1")
-                Call FncFncCSV_Data_Set(intLine, 91, NumericErrorMessage(strName))
+                Call FncCSV_Data_Set(intLine, 90, "1")
+                Call FncCSV_Data_Set(intLine, 91, NumericErrorMessage(strName))
             End If
         End If
 
@@ -457,7 +457,7 @@ Err_Render:
     ''' 90 are layout items. 90 sets the error flag, 91 appends a message and 92 marks a
     ''' column-count error; none of these read the layout table.
     ''' </summary>
-    Private Function FncFncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
+    Private Function FncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
 
         Dim bolRetun As Boolean = True
         Dim strItemName As String
@@ -718,7 +718,7 @@ Err_Render:
 
         End With
 
-        FncFncCSV_Data_Set = bolRetun
+        FncCSV_Data_Set = bolRetun
 
     End Function
 
@@ -797,7 +797,6 @@ Err_Render:
     ''↓↓20091020↓↓
     Public Sub subXml_画面定義_Read()
         Dim fs As StreamReader
-        Dim Err As Exception
 
         With gobjCommDB
             ' A console server prefers the layout in the system folder and falls back to the
@@ -822,7 +821,7 @@ Err_Render:
 
                 Call subXml_to_項目Data()
 
-            Catch Err
+            Catch ex As Exception
                 If gobjCommDB.FncGET_MSG(90, 90) Then  'ERRメッセージ取得
                     MsgBox(gobjCommDB.mstrMsg_1)
                 End If
@@ -1385,15 +1384,15 @@ Err_Render:
         For intI = 0 To strData.GetUpperBound(0)
             Select Case intI
                 Case 0
-                    gudtCommandData(1).mstrConnand = strData(0)
+                    gudtCommandData(1).mstrCommand = strData(0)
                 Case 1
-                    gudtCommandData(2).mstrConnand = strData(1)
+                    gudtCommandData(2).mstrCommand = strData(1)
                 Case 2
-                    gudtCommandData(3).mstrConnand = strData(2)
+                    gudtCommandData(3).mstrCommand = strData(2)
                 Case 3
-                    gudtCommandData(4).mstrConnand = strData(3)
+                    gudtCommandData(4).mstrCommand = strData(3)
                 Case 4
-                    gudtCommandData(5).mstrConnand = strData(4)
+                    gudtCommandData(5).mstrCommand = strData(4)
 
             End Select
         Next
@@ -1704,7 +1703,7 @@ Err_Render:
 
         Fnc実行処理 = True
 
-        intCount = gstrCSV_File_Co
+        intCount = gintCSV_File_Co
 
         ' gintWrite_Co counts lines without errors, and gintTouroku_Co counts lines placed into
         ' slips.

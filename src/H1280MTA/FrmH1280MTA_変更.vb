@@ -1,13 +1,13 @@
 Namespace H1280MTA
     ''' <summary>
     ''' 商品CSV定義の変更画面。
-    ''' One row per field of hXml画面定義. 登録 writes the definition to the product sub-form's
+    ''' One row per field of mXml画面定義. 登録 writes the definition to the product sub-form's
     ''' mstrXml画面定義_File and sets gblnSetFlag; 中止 closes with no change.
     ''' </summary>
     Public Class FrmH1280MTA_変更
         Inherits System.Windows.Forms.Form
 
-        Public hXml画面定義 As mFrmH1280MTA.XmlData
+        Public mXml画面定義 As mFrmH1280MTA.XmlData
         Public gblnRead_only As Boolean
         Public gblnSetFlag As Boolean
 
@@ -16,11 +16,11 @@ Namespace H1280MTA
 
         Private Sub FrmH1280MTA_変更_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
             mstrXml画面定義_File = fnc主画面().mH1280MTA.mstrXml画面定義_File
-            mgrd定義 = fnc画面作成(Me, "商品ＣＳＶ取込　定義変更", hXml画面定義, mstrXml画面定義_File, gblnRead_only, AddressOf sub登録)
+            mgrd定義 = fnc画面作成(Me, "商品ＣＳＶ取込　定義変更", mXml画面定義, mstrXml画面定義_File, gblnRead_only, AddressOf sub登録)
         End Sub
 
         Private Sub sub登録()
-            hXml画面定義 = fnc定義登録(mgrd定義, hXml画面定義, mstrXml画面定義_File)
+            mXml画面定義 = fnc定義登録(mgrd定義, mXml画面定義, mstrXml画面定義_File)
             gblnSetFlag = True
             Me.Close()
         End Sub

@@ -34,7 +34,7 @@ Namespace H1280MTA
         Public gstrPrinterNm As String
         Public gudt帳票ヘッダー項目Data(4) As 帳票ヘッダー項目
         Public gintMax_Colam As Integer
-        Public gstrCSV_File_Co As Integer
+        Public gintCSV_File_Co As Integer
         Public gintOK_Co As Integer
         Public gblnInsert As Boolean
         Public gblnUpdate As Boolean

@@ -91,123 +91,123 @@ Partial Public Class mFrmH1280MTA
     Public Function sub変更() As Boolean
         Dim Frm As New FrmH1280MTA_変更
 
-        Frm.hXml画面定義.Xml名称 = mXml画面定義.Xml名称
-        Frm.hXml画面定義.Xmlタイトル = mXml画面定義.Xmlタイトル
-        Frm.hXml画面定義.Xml種別 = mXml画面定義.Xml種別
-        Frm.hXml画面定義.Xmlヘダー = mXml画面定義.Xmlヘダー
-        Frm.hXml画面定義.Xml店舗 = mXml画面定義.Xml店舗
-        Frm.hXml画面定義.Xml商品 = mXml画面定義.Xml商品
-        Frm.hXml画面定義.Xmlサブ = mXml画面定義.Xmlサブ
-        Frm.hXml画面定義.Xml漢字 = mXml画面定義.Xml漢字
-        Frm.hXml画面定義.Xmlカナ = mXml画面定義.Xmlカナ
-        Frm.hXml画面定義.Xml規格 = mXml画面定義.Xml規格
-        Frm.hXml画面定義.Xml部門 = mXml画面定義.Xml部門
-        Frm.hXml画面定義.Xmlメーカー = mXml画面定義.Xmlメーカー
-        Frm.hXml画面定義.Xmlクラス = mXml画面定義.Xmlクラス
-        Frm.hXml画面定義.Xmlレポ = mXml画面定義.Xmlレポ
-        Frm.hXml画面定義.Xml品番 = mXml画面定義.Xml品番
-        Frm.hXml画面定義.Xmlカラー = mXml画面定義.Xmlカラー
-        Frm.hXml画面定義.Xmlサイズ = mXml画面定義.Xmlサイズ
-        Frm.hXml画面定義.Xml税売上 = mXml画面定義.Xml税売上
-        Frm.hXml画面定義.Xml税仕入 = mXml画面定義.Xml税仕入
-        Frm.hXml画面定義.Xml委託 = mXml画面定義.Xml委託
-        Frm.hXml画面定義.Xmlセット = mXml画面定義.Xmlセット
-        Frm.hXml画面定義.Xml値引1 = mXml画面定義.Xml値引1
-        Frm.hXml画面定義.Xml値引2 = mXml画面定義.Xml値引2
-        Frm.hXml画面定義.Xmlポイント = mXml画面定義.Xmlポイント
-        Frm.hXml画面定義.Xmlミックス = mXml画面定義.Xmlミックス
-        Frm.hXml画面定義.Xml棚番 = mXml画面定義.Xml棚番
-        Frm.hXml画面定義.Xml担当者 = mXml画面定義.Xml担当者
-        Frm.hXml画面定義.Xml酒級 = mXml画面定義.Xml酒級
-        Frm.hXml画面定義.Xml度数 = mXml画面定義.Xml度数
-        Frm.hXml画面定義.Xml容量 = mXml画面定義.Xml容量
-        Frm.hXml画面定義.Xml入り数 = mXml画面定義.Xml入り数
-        Frm.hXml画面定義.Xml単位 = mXml画面定義.Xml単位
-        Frm.hXml画面定義.Xml定価 = mXml画面定義.Xml定価
-        Frm.hXml画面定義.Xml移動平均 = mXml画面定義.Xml移動平均
-        Frm.hXml画面定義.Xml仕入先 = mXml画面定義.Xml仕入先
-        Frm.hXml画面定義.Xml売価込 = mXml画面定義.Xml売価込
-        Frm.hXml画面定義.Xml売価 = mXml画面定義.Xml売価
-        Frm.hXml画面定義.Xml原価込 = mXml画面定義.Xml原価込
-        Frm.hXml画面定義.Xml原価 = mXml画面定義.Xml原価
-        Frm.hXml画面定義.Xml特売価込 = mXml画面定義.Xml特売価込
-        Frm.hXml画面定義.Xml特売価 = mXml画面定義.Xml特売価
-        Frm.hXml画面定義.Xml特原価込 = mXml画面定義.Xml特原価込
-        Frm.hXml画面定義.Xml特原価 = mXml画面定義.Xml特原価
-        Frm.hXml画面定義.Xml仕入先1 = mXml画面定義.Xml仕入先1
-        Frm.hXml画面定義.Xml売価1込 = mXml画面定義.Xml売価1込
-        Frm.hXml画面定義.Xml売価1 = mXml画面定義.Xml売価1
-        Frm.hXml画面定義.Xml原価1込 = mXml画面定義.Xml原価1込
-        Frm.hXml画面定義.Xml原価1 = mXml画面定義.Xml原価1
-        Frm.hXml画面定義.Xml仕入先2 = mXml画面定義.Xml仕入先2
-        Frm.hXml画面定義.Xml売価2込 = mXml画面定義.Xml売価2込
-        Frm.hXml画面定義.Xml売価2 = mXml画面定義.Xml売価2
-        Frm.hXml画面定義.Xml原価2込 = mXml画面定義.Xml原価2込
-        Frm.hXml画面定義.Xml原価2 = mXml画面定義.Xml原価2
-        Frm.hXml画面定義.Xml顧客単価1 = mXml画面定義.Xml顧客単価1
-        Frm.hXml画面定義.Xml顧客単価2 = mXml画面定義.Xml顧客単価2
-        Frm.hXml画面定義.Xml顧客単価3 = mXml画面定義.Xml顧客単価3
-        Frm.hXml画面定義.Xml最終売上 = mXml画面定義.Xml最終売上
-        Frm.hXml画面定義.Xml最初仕入 = mXml画面定義.Xml最初仕入
-        Frm.hXml画面定義.Xml最終仕入 = mXml画面定義.Xml最終仕入
-        Frm.hXml画面定義.Xmlカラー番 = mXml画面定義.Xmlカラー番
-        Frm.hXml画面定義.Xmlサイズ番 = mXml画面定義.Xmlサイズ番
-        Frm.hXml画面定義.Xml季節 = mXml画面定義.Xml季節
-        Frm.hXml画面定義.Xml原価金額 = mXml画面定義.Xml原価金額
-        Frm.hXml画面定義.Xmlプレス = mXml画面定義.Xmlプレス
-        Frm.hXml画面定義.Xml企画1 = mXml画面定義.Xml企画1
-        Frm.hXml画面定義.Xml企画2 = mXml画面定義.Xml企画2
-        Frm.hXml画面定義.Xml企画3 = mXml画面定義.Xml企画3
-        Frm.hXml画面定義.Xml企画4 = mXml画面定義.Xml企画4
-        Frm.hXml画面定義.Xml企画5 = mXml画面定義.Xml企画5
-        Frm.hXml画面定義.Xml企画6 = mXml画面定義.Xml企画6
-        Frm.hXml画面定義.Xml品番1 = mXml画面定義.Xml品番1
-        Frm.hXml画面定義.Xml品番2 = mXml画面定義.Xml品番2
-        Frm.hXml画面定義.Xml在庫数量 = mXml画面定義.Xml在庫数量
-        Frm.hXml画面定義.Xml在庫下代 = mXml画面定義.Xml在庫下代
-        Frm.hXml画面定義.Xml在庫上代 = mXml画面定義.Xml在庫上代
-        Frm.hXml画面定義.Xml自由1 = mXml画面定義.Xml自由1
-        Frm.hXml画面定義.Xml緊急登録 = mXml画面定義.Xml緊急登録
-        Frm.hXml画面定義.Xml決済日付 = mXml画面定義.Xml決済日付
-        Frm.hXml画面定義.Xml顧客売価1 = mXml画面定義.Xml顧客売価1
-        Frm.hXml画面定義.Xml顧客売価2 = mXml画面定義.Xml顧客売価2
-        Frm.hXml画面定義.Xml顧客売価3 = mXml画面定義.Xml顧客売価3
-        Frm.hXml画面定義.Xml顧客売価4 = mXml画面定義.Xml顧客売価4
-        Frm.hXml画面定義.Xml顧客売価5 = mXml画面定義.Xml顧客売価5
-        Frm.hXml画面定義.Xml顧客売価6 = mXml画面定義.Xml顧客売価6
-        Frm.hXml画面定義.Xml顧客売価7 = mXml画面定義.Xml顧客売価7
-        Frm.hXml画面定義.Xml顧客売価8 = mXml画面定義.Xml顧客売価8
-        Frm.hXml画面定義.Xml顧客売価9 = mXml画面定義.Xml顧客売価9
-        Frm.hXml画面定義.Xml顧客売価10 = mXml画面定義.Xml顧客売価10
-        Frm.hXml画面定義.Xml顧客売価1S = mXml画面定義.Xml顧客売価1S
-        Frm.hXml画面定義.Xml顧客売価2S = mXml画面定義.Xml顧客売価2S
-        Frm.hXml画面定義.Xml顧客売価3S = mXml画面定義.Xml顧客売価3S
-        Frm.hXml画面定義.Xml顧客売価4S = mXml画面定義.Xml顧客売価4S
-        Frm.hXml画面定義.Xml顧客売価5S = mXml画面定義.Xml顧客売価5S
-        Frm.hXml画面定義.Xml顧客売価6S = mXml画面定義.Xml顧客売価6S
-        Frm.hXml画面定義.Xml顧客売価7S = mXml画面定義.Xml顧客売価7S
-        Frm.hXml画面定義.Xml顧客売価8S = mXml画面定義.Xml顧客売価8S
-        Frm.hXml画面定義.Xml顧客売価9S = mXml画面定義.Xml顧客売価9S
-        Frm.hXml画面定義.Xml顧客売価10S = mXml画面定義.Xml顧客売価10S
-        Frm.hXml画面定義.Xml発売日 = mXml画面定義.Xml発売日
-        Frm.hXml画面定義.Xml締切日 = mXml画面定義.Xml締切日
-        Frm.hXml画面定義.Xmlメモ = mXml画面定義.Xmlメモ
-        Frm.hXml画面定義.Xml売上値引率 = mXml画面定義.Xml売上値引率
-        Frm.hXml画面定義.Xml最小発注数 = mXml画面定義.Xml最小発注数
-        Frm.hXml画面定義.Xml最大発注数 = mXml画面定義.Xml最大発注数
-        Frm.hXml画面定義.Xml画像ファイル名 = mXml画面定義.Xml画像ファイル名
-        Frm.hXml画面定義.Xml免税区分 = mXml画面定義.Xml免税区分
-        Frm.hXml画面定義.Xml付与ポイント = mXml画面定義.Xml付与ポイント
-        Frm.hXml画面定義.Xml発注区分 = mXml画面定義.Xml発注区分
-        Frm.hXml画面定義.Xml発注単位 = mXml画面定義.Xml発注単位
-        Frm.hXml画面定義.Xml発注停止 = mXml画面定義.Xml発注停止
-        Frm.hXml画面定義.Xml発注点 = mXml画面定義.Xml発注点
-        Frm.hXml画面定義.Xml適正在庫 = mXml画面定義.Xml適正在庫
-        Frm.hXml画面定義.Xml読込ファイル = mXml画面定義.Xml読込ファイル
-        Frm.hXml画面定義.Xml正常ファイル = mXml画面定義.Xml正常ファイル
-        Frm.hXml画面定義.Xmlエラーファイル = mXml画面定義.Xmlエラーファイル
-        Frm.hXml画面定義.Xml帳票ヘッダーA = mXml画面定義.Xml帳票ヘッダーA
-        Frm.hXml画面定義.Xmlプリンター = mXml画面定義.Xmlプリンター
+        Frm.mXml画面定義.Xml名称 = mXml画面定義.Xml名称
+        Frm.mXml画面定義.Xmlタイトル = mXml画面定義.Xmlタイトル
+        Frm.mXml画面定義.Xml種別 = mXml画面定義.Xml種別
+        Frm.mXml画面定義.Xmlヘダー = mXml画面定義.Xmlヘダー
+        Frm.mXml画面定義.Xml店舗 = mXml画面定義.Xml店舗
+        Frm.mXml画面定義.Xml商品 = mXml画面定義.Xml商品
+        Frm.mXml画面定義.Xmlサブ = mXml画面定義.Xmlサブ
+        Frm.mXml画面定義.Xml漢字 = mXml画面定義.Xml漢字
+        Frm.mXml画面定義.Xmlカナ = mXml画面定義.Xmlカナ
+        Frm.mXml画面定義.Xml規格 = mXml画面定義.Xml規格
+        Frm.mXml画面定義.Xml部門 = mXml画面定義.Xml部門
+        Frm.mXml画面定義.Xmlメーカー = mXml画面定義.Xmlメーカー
+        Frm.mXml画面定義.Xmlクラス = mXml画面定義.Xmlクラス
+        Frm.mXml画面定義.Xmlレポ = mXml画面定義.Xmlレポ
+        Frm.mXml画面定義.Xml品番 = mXml画面定義.Xml品番
+        Frm.mXml画面定義.Xmlカラー = mXml画面定義.Xmlカラー
+        Frm.mXml画面定義.Xmlサイズ = mXml画面定義.Xmlサイズ
+        Frm.mXml画面定義.Xml税売上 = mXml画面定義.Xml税売上
+        Frm.mXml画面定義.Xml税仕入 = mXml画面定義.Xml税仕入
+        Frm.mXml画面定義.Xml委託 = mXml画面定義.Xml委託
+        Frm.mXml画面定義.Xmlセット = mXml画面定義.Xmlセット
+        Frm.mXml画面定義.Xml値引1 = mXml画面定義.Xml値引1
+        Frm.mXml画面定義.Xml値引2 = mXml画面定義.Xml値引2
+        Frm.mXml画面定義.Xmlポイント = mXml画面定義.Xmlポイント
+        Frm.mXml画面定義.Xmlミックス = mXml画面定義.Xmlミックス
+        Frm.mXml画面定義.Xml棚番 = mXml画面定義.Xml棚番
+        Frm.mXml画面定義.Xml担当者 = mXml画面定義.Xml担当者
+        Frm.mXml画面定義.Xml酒級 = mXml画面定義.Xml酒級
+        Frm.mXml画面定義.Xml度数 = mXml画面定義.Xml度数
+        Frm.mXml画面定義.Xml容量 = mXml画面定義.Xml容量
+        Frm.mXml画面定義.Xml入り数 = mXml画面定義.Xml入り数
+        Frm.mXml画面定義.Xml単位 = mXml画面定義.Xml単位
+        Frm.mXml画面定義.Xml定価 = mXml画面定義.Xml定価
+        Frm.mXml画面定義.Xml移動平均 = mXml画面定義.Xml移動平均
+        Frm.mXml画面定義.Xml仕入先 = mXml画面定義.Xml仕入先
+        Frm.mXml画面定義.Xml売価込 = mXml画面定義.Xml売価込
+        Frm.mXml画面定義.Xml売価 = mXml画面定義.Xml売価
+        Frm.mXml画面定義.Xml原価込 = mXml画面定義.Xml原価込
+        Frm.mXml画面定義.Xml原価 = mXml画面定義.Xml原価
+        Frm.mXml画面定義.Xml特売価込 = mXml画面定義.Xml特売価込
+        Frm.mXml画面定義.Xml特売価 = mXml画面定義.Xml特売価
+        Frm.mXml画面定義.Xml特原価込 = mXml画面定義.Xml特原価込
+        Frm.mXml画面定義.Xml特原価 = mXml画面定義.Xml特原価
+        Frm.mXml画面定義.Xml仕入先1 = mXml画面定義.Xml仕入先1
+        Frm.mXml画面定義.Xml売価1込 = mXml画面定義.Xml売価1込
+        Frm.mXml画面定義.Xml売価1 = mXml画面定義.Xml売価1
+        Frm.mXml画面定義.Xml原価1込 = mXml画面定義.Xml原価1込
+        Frm.mXml画面定義.Xml原価1 = mXml画面定義.Xml原価1
+        Frm.mXml画面定義.Xml仕入先2 = mXml画面定義.Xml仕入先2
+        Frm.mXml画面定義.Xml売価2込 = mXml画面定義.Xml売価2込
+        Frm.mXml画面定義.Xml売価2 = mXml画面定義.Xml売価2
+        Frm.mXml画面定義.Xml原価2込 = mXml画面定義.Xml原価2込
+        Frm.mXml画面定義.Xml原価2 = mXml画面定義.Xml原価2
+        Frm.mXml画面定義.Xml顧客単価1 = mXml画面定義.Xml顧客単価1
+        Frm.mXml画面定義.Xml顧客単価2 = mXml画面定義.Xml顧客単価2
+        Frm.mXml画面定義.Xml顧客単価3 = mXml画面定義.Xml顧客単価3
+        Frm.mXml画面定義.Xml最終売上 = mXml画面定義.Xml最終売上
+        Frm.mXml画面定義.Xml最初仕入 = mXml画面定義.Xml最初仕入
+        Frm.mXml画面定義.Xml最終仕入 = mXml画面定義.Xml最終仕入
+        Frm.mXml画面定義.Xmlカラー番 = mXml画面定義.Xmlカラー番
+        Frm.mXml画面定義.Xmlサイズ番 = mXml画面定義.Xmlサイズ番
+        Frm.mXml画面定義.Xml季節 = mXml画面定義.Xml季節
+        Frm.mXml画面定義.Xml原価金額 = mXml画面定義.Xml原価金額
+        Frm.mXml画面定義.Xmlプレス = mXml画面定義.Xmlプレス
+        Frm.mXml画面定義.Xml企画1 = mXml画面定義.Xml企画1
+        Frm.mXml画面定義.Xml企画2 = mXml画面定義.Xml企画2
+        Frm.mXml画面定義.Xml企画3 = mXml画面定義.Xml企画3
+        Frm.mXml画面定義.Xml企画4 = mXml画面定義.Xml企画4
+        Frm.mXml画面定義.Xml企画5 = mXml画面定義.Xml企画5
+        Frm.mXml画面定義.Xml企画6 = mXml画面定義.Xml企画6
+        Frm.mXml画面定義.Xml品番1 = mXml画面定義.Xml品番1
+        Frm.mXml画面定義.Xml品番2 = mXml画面定義.Xml品番2
+        Frm.mXml画面定義.Xml在庫数量 = mXml画面定義.Xml在庫数量
+        Frm.mXml画面定義.Xml在庫下代 = mXml画面定義.Xml在庫下代
+        Frm.mXml画面定義.Xml在庫上代 = mXml画面定義.Xml在庫上代
+        Frm.mXml画面定義.Xml自由1 = mXml画面定義.Xml自由1
+        Frm.mXml画面定義.Xml緊急登録 = mXml画面定義.Xml緊急登録
+        Frm.mXml画面定義.Xml決済日付 = mXml画面定義.Xml決済日付
+        Frm.mXml画面定義.Xml顧客売価1 = mXml画面定義.Xml顧客売価1
+        Frm.mXml画面定義.Xml顧客売価2 = mXml画面定義.Xml顧客売価2
+        Frm.mXml画面定義.Xml顧客売価3 = mXml画面定義.Xml顧客売価3
+        Frm.mXml画面定義.Xml顧客売価4 = mXml画面定義.Xml顧客売価4
+        Frm.mXml画面定義.Xml顧客売価5 = mXml画面定義.Xml顧客売価5
+        Frm.mXml画面定義.Xml顧客売価6 = mXml画面定義.Xml顧客売価6
+        Frm.mXml画面定義.Xml顧客売価7 = mXml画面定義.Xml顧客売価7
+        Frm.mXml画面定義.Xml顧客売価8 = mXml画面定義.Xml顧客売価8
+        Frm.mXml画面定義.Xml顧客売価9 = mXml画面定義.Xml顧客売価9
+        Frm.mXml画面定義.Xml顧客売価10 = mXml画面定義.Xml顧客売価10
+        Frm.mXml画面定義.Xml顧客売価1S = mXml画面定義.Xml顧客売価1S
+        Frm.mXml画面定義.Xml顧客売価2S = mXml画面定義.Xml顧客売価2S
+        Frm.mXml画面定義.Xml顧客売価3S = mXml画面定義.Xml顧客売価3S
+        Frm.mXml画面定義.Xml顧客売価4S = mXml画面定義.Xml顧客売価4S
+        Frm.mXml画面定義.Xml顧客売価5S = mXml画面定義.Xml顧客売価5S
+        Frm.mXml画面定義.Xml顧客売価6S = mXml画面定義.Xml顧客売価6S
+        Frm.mXml画面定義.Xml顧客売価7S = mXml画面定義.Xml顧客売価7S
+        Frm.mXml画面定義.Xml顧客売価8S = mXml画面定義.Xml顧客売価8S
+        Frm.mXml画面定義.Xml顧客売価9S = mXml画面定義.Xml顧客売価9S
+        Frm.mXml画面定義.Xml顧客売価10S = mXml画面定義.Xml顧客売価10S
+        Frm.mXml画面定義.Xml発売日 = mXml画面定義.Xml発売日
+        Frm.mXml画面定義.Xml締切日 = mXml画面定義.Xml締切日
+        Frm.mXml画面定義.Xmlメモ = mXml画面定義.Xmlメモ
+        Frm.mXml画面定義.Xml売上値引率 = mXml画面定義.Xml売上値引率
+        Frm.mXml画面定義.Xml最小発注数 = mXml画面定義.Xml最小発注数
+        Frm.mXml画面定義.Xml最大発注数 = mXml画面定義.Xml最大発注数
+        Frm.mXml画面定義.Xml画像ファイル名 = mXml画面定義.Xml画像ファイル名
+        Frm.mXml画面定義.Xml免税区分 = mXml画面定義.Xml免税区分
+        Frm.mXml画面定義.Xml付与ポイント = mXml画面定義.Xml付与ポイント
+        Frm.mXml画面定義.Xml発注区分 = mXml画面定義.Xml発注区分
+        Frm.mXml画面定義.Xml発注単位 = mXml画面定義.Xml発注単位
+        Frm.mXml画面定義.Xml発注停止 = mXml画面定義.Xml発注停止
+        Frm.mXml画面定義.Xml発注点 = mXml画面定義.Xml発注点
+        Frm.mXml画面定義.Xml適正在庫 = mXml画面定義.Xml適正在庫
+        Frm.mXml画面定義.Xml読込ファイル = mXml画面定義.Xml読込ファイル
+        Frm.mXml画面定義.Xml正常ファイル = mXml画面定義.Xml正常ファイル
+        Frm.mXml画面定義.Xmlエラーファイル = mXml画面定義.Xmlエラーファイル
+        Frm.mXml画面定義.Xml帳票ヘッダーA = mXml画面定義.Xml帳票ヘッダーA
+        Frm.mXml画面定義.Xmlプリンター = mXml画面定義.Xmlプリンター
 
         Frm.gblnRead_only = False
 
@@ -331,7 +331,7 @@ Partial Public Class mFrmH1280MTA
 
             RaiseEvent ProgressChanged(lngFile_Co)
         End While
-        gstrCSV_File_Co = lngFile_Co
+        gintCSV_File_Co = lngFile_Co
 
         RaiseEvent FooterMessageChanged("商品読込処理を終了しました。", False)
 
@@ -365,8 +365,8 @@ Partial Public Class mFrmH1280MTA
         ' A row with too few columns gets one error and returns before the field checks and the
         ' duplicate check.
         If strStr.Length < gintMax_colam Then
-            FncFncCSV_Data_Set(intLine, 192, "9")
-            FncFncCSV_Data_Set(intLine, 191, FormatErrorMessage(strStr.Length))
+            FncCSV_Data_Set(intLine, 192, "9")
+            FncCSV_Data_Set(intLine, 191, FormatErrorMessage(strStr.Length))
             gintNG_Co = gintNG_Co + 1
             Return False
         End If
@@ -473,18 +473,18 @@ Partial Public Class mFrmH1280MTA
         If FncNumeric_check(strData, intNumeric) Then           '数値チェック
             If FncZero_check(strData, intZero, intNumeric) Then     'ゼロチェック
                 If FncByte_check(strData, intByte, intNumeric) Then 'バイト数のチェック
-                    Call FncFncCSV_Data_Set(intLine, intXml, strData)
+                    Call FncCSV_Data_Set(intLine, intXml, strData)
                 Else
-                    Call FncFncCSV_Data_Set(intLine, 190, "1")
-                    Call FncFncCSV_Data_Set(intLine, 191, ByteErrorMessage(strName))
+                    Call FncCSV_Data_Set(intLine, 190, "1")
+                    Call FncCSV_Data_Set(intLine, 191, ByteErrorMessage(strName))
                 End If
             Else
-                Call FncFncCSV_Data_Set(intLine, 190, "1")
-                Call FncFncCSV_Data_Set(intLine, 191, ZeroErrorMessage(strName))
+                Call FncCSV_Data_Set(intLine, 190, "1")
+                Call FncCSV_Data_Set(intLine, 191, ZeroErrorMessage(strName))
             End If
         Else
-            Call FncFncCSV_Data_Set(intLine, 190, "1")
-            Call FncFncCSV_Data_Set(intLine, 191, NumericErrorMessage(strName))
+            Call FncCSV_Data_Set(intLine, 190, "1")
+            Call FncCSV_Data_Set(intLine, 191, NumericErrorMessage(strName))
         End If
 
     End Function

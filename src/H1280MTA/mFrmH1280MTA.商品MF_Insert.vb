@@ -21,7 +21,7 @@ Partial Public Class mFrmH1280MTA
         Fnc商品MF_処理_Insert = True
 
         ' Import rows are numbered from 1 to lngMax.
-        lngMax = gstrCSV_File_Co
+        lngMax = gintCSV_File_Co
         gintTouroku_ICo = 0
         gintTouroku_UCo = 0
 
@@ -51,7 +51,7 @@ Partial Public Class mFrmH1280MTA
                                 ' Only items not already on file under this store and code go
                                 ' further. Rows with an error flag set were skipped one line
                                 ' earlier.
-                                If FncSyhon_Check(inttencd, longSyohnCD) = False Then
+                                If FncSyohn_Check(inttencd, longSyohnCD) = False Then
                                     .mblnTaisyou = True
 
                                     lngJ = lngJ + 1
@@ -134,7 +134,7 @@ Partial Public Class mFrmH1280MTA
                             inttencd = 0
                             longSyohnCD = .mlngCD
 
-                            If FncSyhon_Check(inttencd, longSyohnCD) = False Then
+                            If FncSyohn_Check(inttencd, longSyohnCD) = False Then
                                 .mblnTaisyou = True
 
                                 lngJ = lngJ + 1
@@ -198,7 +198,7 @@ Partial Public Class mFrmH1280MTA
                                 ' The check uses store 0, not the current store, so an item gets a
                                 ' copy in every store exactly when it was absent from the
                                 ' company-wide file.
-                                If FncSyhon_Check(0, longSyohnCD) = False Then
+                                If FncSyohn_Check(0, longSyohnCD) = False Then
                                     lngJ = lngJ + 1
 
                                     If gintAutoTaxInOut_In = 1 Then
@@ -240,14 +240,14 @@ Partial Public Class mFrmH1280MTA
     '   Date    ： 2005/01/31
     '   Parma   ： 戻り値   -   True:重複あり   False:重複なし
     '---------------------------------------------------------------------------------------
-    Private Function FncSyhon_Check(intTenpo As Integer, lngJAN As Long) As Boolean
+    Private Function FncSyohn_Check(intTenpo As Integer, lngJAN As Long) As Boolean
 
         ' Returns True when a row with key (store, code) already exists in gdtbSyohn. Rows.Find
         ' needs that table to have a two-part primary key in this order; otherwise it throws.
         Dim objRow As DataRow
         Dim strKeys(1) As Object
 
-        FncSyhon_Check = False
+        FncSyohn_Check = False
 
         ' The key order must match the primary key column order of gdtbSyohn.
         strKeys(0) = intTenpo
@@ -255,9 +255,9 @@ Partial Public Class mFrmH1280MTA
         objRow = gdtbSyohn.Rows.Find(strKeys)
 
         If objRow Is Nothing Then   '20191118 追加
-            FncSyhon_Check = False
+            FncSyohn_Check = False
         Else
-            FncSyhon_Check = True
+            FncSyohn_Check = True
         End If
 
     End Function
@@ -267,22 +267,22 @@ Partial Public Class mFrmH1280MTA
     ''   Date    ： 2005/01/31
     ''   Parma   ： 戻り値   -   True:重複あり   False:重複なし
     ''---------------------------------------------------------------------------------------
-    Private Function FncSyhonH_Check(intTenpo As Integer, lngJAN As Long) As Boolean
+    Private Function FncSyohnH_Check(intTenpo As Integer, lngJAN As Long) As Boolean
 
-        ' Same rule as FncSyhon_Check, but against gdtbSyohnH.
+        ' Same rule as FncSyohn_Check, but against gdtbSyohnH.
         Dim objRow As DataRow
         Dim strKeys(1) As Object
 
-        FncSyhonH_Check = False
+        FncSyohnH_Check = False
 
         strKeys(0) = intTenpo
         strKeys(1) = lngJAN
         objRow = gdtbSyohnH.Rows.Find(strKeys)
 
         If objRow Is Nothing Then   '20191118 追加
-            FncSyhonH_Check = False
+            FncSyohnH_Check = False
         Else
-            FncSyhonH_Check = True
+            FncSyohnH_Check = True
         End If
 
     End Function

@@ -18,7 +18,7 @@ Partial Public Class mFrmH1280MTA
         Dim intI As Integer
         Dim intTenpo As Integer
         Dim lngJAN As Long
-        Dim intMax As Integer = gstrCSV_File_Co
+        Dim intMax As Integer = gintCSV_File_Co
 
         gintTouroku_UCo = 0
         If gblnUpdate = True Then
@@ -47,7 +47,7 @@ Partial Public Class mFrmH1280MTA
                                 lngJAN = .mlngCD
                                 ' Only products that already exist are updated here. Rows that
                                 ' don't match stay unmarked.
-                                If FncSyhon_Check(intTenpo, lngJAN) = True Then
+                                If FncSyohn_Check(intTenpo, lngJAN) = True Then
                                     .mblnTaisyou = True
                                     intF = intF + 1
 
@@ -121,7 +121,7 @@ Partial Public Class mFrmH1280MTA
                         If .mintERR = 0 Then
                             intTenpo = 0
                             lngJAN = .mlngCD
-                            If FncSyhon_Check(intTenpo, lngJAN) = True Then
+                            If FncSyohn_Check(intTenpo, lngJAN) = True Then
                                 .mblnTaisyou = True
                                 intF = intF + 1
 
@@ -178,7 +178,7 @@ Partial Public Class mFrmH1280MTA
                                 lngJAN = .mlngCD
                                 ' Existence is checked against store 0, while the array entry
                                 ' carries the store of this pass.
-                                If FncSyhon_Check(0, lngJAN) = True Then
+                                If FncSyohn_Check(0, lngJAN) = True Then
                                     .mblnTaisyou = True
                                     intF = intF + 1
 
@@ -236,7 +236,7 @@ Partial Public Class mFrmH1280MTA
         Dim intI As Integer
         Dim intTenpo As Integer
         Dim lngJAN As Long
-        Dim intMax As Integer = gstrCSV_File_Co
+        Dim intMax As Integer = gintCSV_File_Co
 
         gintTouroku_ICo = 0
         gintTouroku_UCo = 0
@@ -262,7 +262,7 @@ Partial Public Class mFrmH1280MTA
 
                                 ' Rows that already have an order-settings row for this store are
                                 ' skipped; Fnc商品発注_Update handles those.
-                                If FncSyhonH_Check(intTenpo, lngJAN) = False Then
+                                If FncSyohnH_Check(intTenpo, lngJAN) = False Then
                                     intF = intF + 1
                                     Call subSyohnH配列_Data_In_set(intTenpo, intI, intF)
                                 End If
@@ -299,15 +299,15 @@ Partial Public Class mFrmH1280MTA
                             intTenpo = 0
                             lngJAN = .mlngCD
 
-                            If FncSyhonH_Check(intTenpo, lngJAN) = False Then
-                                ' The two branches test opposite results of FncSyhon_Check, so a
+                            If FncSyohnH_Check(intTenpo, lngJAN) = False Then
+                                ' The two branches test opposite results of FncSyohn_Check, so a
                                 ' row is added at most once. gblnInsert is already True here, so
                                 ' the second branch takes every product not yet in the master.
-                                If gblnUpdate = True And FncSyhon_Check(intTenpo, lngJAN) = True Then
+                                If gblnUpdate = True And FncSyohn_Check(intTenpo, lngJAN) = True Then
                                     intF = intF + 1
                                     Call subSyohnH配列_Data_In_set(intTenpo, intI, intF)
                                 End If
-                                If gblnInsert = True And FncSyhon_Check(intTenpo, lngJAN) = False Then
+                                If gblnInsert = True And FncSyohn_Check(intTenpo, lngJAN) = False Then
                                     intF = intF + 1
                                     Call subSyohnH配列_Data_In_set(intTenpo, intI, intF)
                                 End If
@@ -346,7 +346,7 @@ Partial Public Class mFrmH1280MTA
         Dim intI As Integer
         Dim intTenpo As Integer
         Dim lngJAN As Long
-        Dim intMax As Integer = gstrCSV_File_Co
+        Dim intMax As Integer = gintCSV_File_Co
 
         With gobjSyohn配列
             ' Switch slots map to item numbers out of order: 4←106, 5←109, 6←107, 7←110, 8←108.
@@ -377,7 +377,7 @@ Partial Public Class mFrmH1280MTA
                                 End If
                                 lngJAN = .mlngCD
 
-                                If FncSyhonH_Check(intTenpo, lngJAN) = True Then
+                                If FncSyohnH_Check(intTenpo, lngJAN) = True Then
                                     intF = intF + 1
                                     Call subSyohnH配列_Data_In_set(intTenpo, intI, intF)
                                 End If
@@ -410,12 +410,12 @@ Partial Public Class mFrmH1280MTA
                         If .mintERR = 0 Then
                             intTenpo = 0
                             lngJAN = .mlngCD
-                            If FncSyhonH_Check(intTenpo, lngJAN) = True Then
-                                If gblnUpdate = True And FncSyhon_Check(intTenpo, lngJAN) = True Then
+                            If FncSyohnH_Check(intTenpo, lngJAN) = True Then
+                                If gblnUpdate = True And FncSyohn_Check(intTenpo, lngJAN) = True Then
                                     intF = intF + 1
                                     Call subSyohnH配列_Data_In_set(intTenpo, intI, intF)
                                 End If
-                                If gblnInsert = True And FncSyhon_Check(intTenpo, lngJAN) = False Then
+                                If gblnInsert = True And FncSyohn_Check(intTenpo, lngJAN) = False Then
                                     intF = intF + 1
                                     Call subSyohnH配列_Data_In_set(intTenpo, intI, intF)
                                 End If
@@ -454,7 +454,7 @@ Partial Public Class mFrmH1280MTA
         Dim intI As Integer
         Dim intTenpo As Integer
         Dim lngJAN As Long
-        Dim intMax As Integer = gstrCSV_File_Co
+        Dim intMax As Integer = gintCSV_File_Co
 
         If gintIni最終仕入Set = 1 Then
             gintLastSiire_Co = 0
@@ -482,7 +482,7 @@ Partial Public Class mFrmH1280MTA
                             End If
 
                             '追加、更新
-                            If FncSyhon_Check(intTenpo, lngJAN) = False Then
+                            If FncSyohn_Check(intTenpo, lngJAN) = False Then
                                 ' For a product not yet in the master, a last-supplier row is
                                 ' written only when a supplier code above zero is given.
                                 If .mintSIIRE > 0 Then

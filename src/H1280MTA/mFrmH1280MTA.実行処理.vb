@@ -231,11 +231,10 @@ Partial Public Class mFrmH1280MTA
         Dim intI As Integer
         Dim strHinban As String
         Dim intLine As Integer
-        ' gstrCSV_File_Co is converted to a row count, and gudtSYOHN is read from index 1 to that
-        ' count.
-        Dim intCSV_COUNT As Integer = gstrCSV_File_Co
+        ' gintCSV_File_Co is the row count, and gudtSYOHN is read from index 1 to that count.
+        Dim intCSV_COUNT As Integer = gintCSV_File_Co
 
-        Dim intF3280MTA As Integer
+        Dim intJ As Integer
 
         Dim wk_Syouhin_dtb As New DataTable
         Dim wk_namst_dtb As New DataTable
@@ -263,7 +262,7 @@ Partial Public Class mFrmH1280MTA
                 If .FncTanakan_Delete() = True Then
                     ' The arrays are re-dimensioned on every store pass, which clears the previous
                     ' store's values. Each pass inserts all valid rows once for that store.
-                    For intF3280MTA = 1 To gintTenpo_max
+                    For intJ = 1 To gintTenpo_max
                         ReDim .mintKAISYA(gintYukouMax - 1)      '店別商品A会社CD
                         ReDim .mintTENPO(gintYukouMax - 1)       '店別商品A店舗CD
                         ReDim .mintTNMTNO(gintYukouMax - 1)      '店別商品A端末番号
@@ -284,7 +283,7 @@ Partial Public Class mFrmH1280MTA
                                 If gudt項目Data(2).intFlag = 1 Then
                                     .mintTTENPO(intLine) = gudtSYOHN(intI).mintTENPO
                                 Else
-                                    .mintTTENPO(intLine) = gintTenpo(intF3280MTA)
+                                    .mintTTENPO(intLine) = gintTenpo(intJ)
                                 End If
                                 .mintTBUMON(intLine) = 0
                                 .mlngTJAN(intLine) = gudtSYOHN(intI).mlngCD
@@ -298,7 +297,7 @@ Partial Public Class mFrmH1280MTA
                         If .FncTanakan_Insert配列() = False Then
                             Fnc商品MF_Get = False
                         End If
-                    Next intF3280MTA
+                    Next intJ
                     If Fnc商品MF_Get = True Then
                         If .FncSyohn_Select_F1280MTA(gdtbSyohn) = True Then
                             ' The history table is read only when at least one of items 106 to 110
@@ -579,7 +578,7 @@ Partial Public Class mFrmH1280MTA
         Dim strHinban As String
         Dim intJ As Integer
         Dim intK As Integer
-        Dim intCSV_COUNT As Integer = gstrCSV_File_Co
+        Dim intCSV_COUNT As Integer = gintCSV_File_Co
 
         ' Part numbers are registered only when gintHinban_Syori is 1 and items 9 and 12 are both
         ' enabled. Otherwise this returns True and gintHinban_Co is left unchanged.
@@ -646,15 +645,15 @@ Partial Public Class mFrmH1280MTA
         ' gdtbHinban. A repeat of the same pair later in the same CSV then returns True, so only
         ' the first row with that pair gets registered.
         FncHinban_Check1 = True
-        Dim drwTarget1(1) As Object
+        Dim objParam(1) As Object
         Dim drwTarget As DataRow
 
-        drwTarget1(0) = intMaker
-        drwTarget1(1) = strHinban
+        objParam(0) = intMaker
+        objParam(1) = strHinban
 
         ' Rows.Find with two key values needs gdtbHinban to have a two-column primary key in
         ' MAKER, HINBAN order. Without it, Find throws instead of returning Nothing.
-        drwTarget = gdtbHinban.Rows.Find(drwTarget1)
+        drwTarget = gdtbHinban.Rows.Find(objParam)
 
         If drwTarget Is Nothing Then
             'DataTableから、1行取得

@@ -18,11 +18,11 @@ Partial Public Class mFrmH1280MTA
     '''<summary>
     '''CSV再読込画面処理
     '''</summary>
-    Private Function FncFncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
+    Private Function FncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
         ' The result is always True. Validation failures go into mintERR and mstrErr instead. A
         ' field that CInt, CLng or CDec cannot convert, including an empty one, throws an
         ' exception, so the caller has to handle it.
-        FncFncCSV_Data_Set = True
+        FncCSV_Data_Set = True
 
         Dim strItem As String = ""
         Dim intCheck As Integer = 0
