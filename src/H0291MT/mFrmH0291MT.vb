@@ -5,7 +5,6 @@ Imports System.Data.Common
 Imports Oracle.DataAccess.Client
 
 Imports H0291HO.ModH0291HO_Main
-Imports H0291HO.ModH0291MT_Main
 Namespace H0291MT
 Partial Public Class mFrmH0291MT
 #Region "        サブ変数　定義         "

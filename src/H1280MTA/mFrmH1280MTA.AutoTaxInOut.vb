@@ -3,10 +3,6 @@ Option Explicit On
 Imports System.Data.OleDb
 Imports GrapeCity.ActiveReports.Export.Pdf.Section
 Imports H0291HO.H1280MTA.ModH1280MTA_Main
-Imports H0291HO.H1280MTA.ModH1280MTA_Sub
-Imports H0291HO.H1280MTA.ModH1280MTA_Grid
-Imports H0291HO.H1280MTA.ModH1280MTA_Enter
-Imports H0291HO.H1280MTA.ModH1280MTA_SSS
 
 Namespace H1280MTA
 Partial Public Class mFrmH1280MTA

@@ -2,11 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports H0291HO.H1280MTA.ModH1280MTA_Main
-Imports H0291HO.H0291HO_Main
-Imports H0291HO.H0291HO_Variable
 Imports H0291HO.ModH0291HO_Main
-Imports H0291HO.ModH0291HO_Namespace
-Imports H0291HO.cH0291HO_Base
 Imports H0291HO.My.Resources
 Imports GrapeCity.ActiveReports
 
