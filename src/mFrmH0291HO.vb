@@ -102,10 +102,10 @@ Public Class mFrmH0291HO
             MsgBox("プログラム開始できませんでした。強制終了いたします。")
             End
         End If
-        ' State 0 is ConnectionState.Closed. In that case the shared connection from gobjCommDB is
-        ' used, and mblnDBOpen marks it for closing in FormClosed. Otherwise this form's
-        ' connection is handed to gobjCommDB and left open on exit.
-        If mcnnMate.State = 0 Then
+        ' When this form's connection is closed, the shared connection from gobjCommDB is used,
+        ' and mblnDBOpen marks it for closing in FormClosed. Otherwise this form's connection is
+        ' handed to gobjCommDB and left open on exit.
+        If mcnnMate.State = ConnectionState.Closed Then
             If gobjCommDB.pfcDBOpen() = False Then
                 MsgBox("データベースに接続できませんでした。強制終了いたします。")
                 End
@@ -558,8 +558,8 @@ Public Class mFrmH0291HO
                     SyohnResultPanel.SyoriCount = 0
                     SyohnResultPanel.TourokuCount = 0
                     SwitchPrintButton()
-                    Fkey(10) = H1280MTA.ModH1280MTA_Main.gintCSV_File_Co > 0
-                    If Fkey(10) Then Fkey(3) = True
+                    Fkey(C_商品実行) = H1280MTA.ModH1280MTA_Main.gintCSV_File_Co > 0
+                    If Fkey(C_商品実行) Then Fkey(C_中止) = True
                     subFkey_Function()
                 Case C_商品実行
                     ' 処理 is the rows without errors, 登録 the rows the run stamped as written to the
@@ -571,7 +571,7 @@ Public Class mFrmH0291HO
                         SyohnResultPanel.TourokuCount = H1280MTA.ModH1280MTA_Main.gudtSYOHN.Count(Function(udt) udt.mintSyoriDate <> 0)
                         SyohnResultPanel.NgFilePath = H1280MTA.ModH1280MTA_Main.gstrNGFile
                     End If
-                    Fkey(10) = False
+                    Fkey(C_商品実行) = False
                     subFkey_Function()
                 Case C_発配読込
                     MateMessageBox.Show(AddressOf ReadHacyuCsv)
@@ -585,8 +585,8 @@ Public Class mFrmH0291HO
                     HaibnResultPanel.SyoriCount = 0
                     HaibnResultPanel.TourokuCount = 0
                     SwitchPrintButton()
-                    Fkey(12) = H0291MT.ModH0291MT_Main.gintCSV_File_Co + gintCSV_File_Co > 0
-                    If Fkey(12) Then Fkey(3) = True
+                    Fkey(C_発配実行) = H0291MT.ModH0291MT_Main.gintCSV_File_Co + gintCSV_File_Co > 0
+                    If Fkey(C_発配実行) Then Fkey(C_中止) = True
                     subFkey_Function()
                 Case C_発配実行
                     ' 発注と配分はそれぞれ別に書き込む。失敗した種類はログもファイル移動もしない:
@@ -606,7 +606,7 @@ Public Class mFrmH0291HO
                     HaibnResultPanel.SyoriCount = gintWrite_Co
                     HaibnResultPanel.TourokuCount = gintTouroku_Co
                     HaibnResultPanel.NgFilePath = gstrNGFile
-                    Fkey(12) = False
+                    Fkey(C_発配実行) = False
                     subFkey_Function()
                 Case C_担当, C_検索
                     subHome_Key_Down(0)
@@ -677,10 +677,10 @@ Public Class mFrmH0291HO
     Private Sub SwitchPrintButton()
         Dim ng_co As Integer = (H1280MTA.ModH1280MTA_Main.gintNG_Co + H0291MT.ModH0291MT_Main.gintNG_Co + gintNG_Co)
         Dim enable As Boolean = ng_co > 0
-        Fkey(5) = enable
-        Fkey(6) = enable
-        Fkey(7) = enable
-        Fkey(8) = enable
+        Fkey(C_表示) = enable
+        Fkey(C_印字) = enable
+        Fkey(C_ＰＤＦ) = enable
+        Fkey(C_ＣＳＶ) = enable
     End Sub
 
     ''' <summary>
@@ -2400,22 +2400,22 @@ Public Class mFrmH0291HO
             .TypeText = gstr種別
             .HasHeader = gint2LineFlag
         End With
-        Fkey(1) = True      'F1:'終了
-        Fkey(3) = False 'F3:中止
-        Fkey(5) = False 'F5:エラー表示
-        Fkey(6) = False 'F6:エラー印字
-        Fkey(7) = False 'F7:エラーPDF
-        Fkey(8) = False 'F8:エラーCSV
-        Fkey(9) = True ' F9:商品読込
-        Fkey(10) = False ' F10:商品実行
-        Fkey(11) = True ' F11:発配読込
-        Fkey(12) = False ' F12:発配実行
-        Fkey(13) = True ' S,F1:'担当者
-        Fkey(17) = True ' S,F5:設定
-        Fkey(21) = True 'S,F9:商品定義
-        Fkey(22) = True 'S,F10:発注定義
-        Fkey(23) = True 'S,F11:配分定義
-        Fkey(24) = True 'S,F12:検索
+        Fkey(C_終了) = True      'F1:'終了
+        Fkey(C_中止) = False 'F3:中止
+        Fkey(C_表示) = False 'F5:エラー表示
+        Fkey(C_印字) = False 'F6:エラー印字
+        Fkey(C_ＰＤＦ) = False 'F7:エラーPDF
+        Fkey(C_ＣＳＶ) = False 'F8:エラーCSV
+        Fkey(C_商品読込) = True ' F9:商品読込
+        Fkey(C_商品実行) = False ' F10:商品実行
+        Fkey(C_発配読込) = True ' F11:発配読込
+        Fkey(C_発配実行) = False ' F12:発配実行
+        Fkey(C_担当) = True ' S,F1:'担当者
+        Fkey(C_設定) = True ' S,F5:設定
+        Fkey(C_商品定義) = True 'S,F9:商品定義
+        Fkey(C_発注定義) = True 'S,F10:発注定義
+        Fkey(C_配分定義) = True 'S,F11:配分定義
+        Fkey(C_検索) = True 'S,F12:検索
         Call subFkey_Function()
 
         CntFP.mcntFPstrMsg = ""
