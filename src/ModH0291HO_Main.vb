@@ -385,15 +385,13 @@ Module ModH0291HO_Main
     ''' </summary>
     Public Function fncTrimByteSize(strSource As String, intWidth As Integer) As String
         Dim intPosi As Integer
-        Dim intData As Integer
         Dim strKEEP As String
         Dim intLen As Integer
 
         ' Concatenating with "" turns Nothing into an empty string. Empty or Nothing input skips
         ' the loop and returns "".
         strKEEP = "" & strSource
-        intData = strKEEP.Length
-        For intPosi = intData To 1 Step -1
+        For intPosi = strKEEP.Length To 1 Step -1
             strKEEP = strSource.Substring(0, intPosi)
             intLen = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(strKEEP)
             If intLen <= intWidth Then

@@ -199,8 +199,6 @@ Public Class mFrmH0291HO
                 ' A HADENGYO of 0 is treated as 100.
                 If gintHADENGYO = 0 Then
                     gintHADENGYO = 100
-                Else
-                    gintHADENGYO = gintHADENGYO
                 End If
 
             End If
@@ -872,7 +870,6 @@ Public Class mFrmH0291HO
             ' While the lookup is open, any subTANTO_Get that runs skips its check. Case 14 clears
             ' the flag before validating the chosen code.
             mblnChk_Cancel = True
-            Dim intKAISYA As Integer = .mintInMaster
             If .mblnInCond1_Flag = True Then
                 .Height = 500
                 If .mblnInCond2_Flag = True Then
@@ -993,7 +990,6 @@ Public Class mFrmH0291HO
 
     Private Sub subＣＳＶ書出処理()
         'Shift-JIS
-        Dim strFileName As String
         Dim intJyotai As Integer
 
         Dim files As List(Of String)
@@ -1015,7 +1011,6 @@ Public Class mFrmH0291HO
         gobjCommDB.mstrCSV_Write_Filter = "CSVファイル(*.csv)|*.CSV"
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         gobjCommDB.pfcCSV_Write_Main()
-        strFileName = gobjCommDB.mstrCSV_Write_File_Name
         intJyotai = gobjCommDB.mintCSV_Write_Status
 
 
@@ -1652,12 +1647,10 @@ Public Class mFrmH0291HO
     ''' arguments are ignored.
     ''' </summary>
     Private Sub subＣｏｍｍａｎｄ項目定義変換処理(ByVal strData() As String)
-        Dim cntSubKey As Integer
         Dim intI As Integer
 
         For intI = 0 To strData.GetUpperBound(0)
-            cntSubKey = intI
-            Select Case cntSubKey
+            Select Case intI
                 Case 0
                     gudtCommandData(1).mstrCommand = strData(0)
                 Case 1
@@ -2441,7 +2434,6 @@ Public Class mFrmH0291HO
 
         gobjCommDB.pfcCSV_Write_Main()
 
-        Dim strFileName As String = gobjCommDB.mstrCSV_Write_File_Name
         Dim intJyotai As Integer = gobjCommDB.mintCSV_Write_Status
         Select Case intJyotai
             Case 0

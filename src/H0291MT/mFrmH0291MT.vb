@@ -119,9 +119,7 @@ Partial Public Class mFrmH0291MT
 
     End Function
     Private Function fncCSV_Write_Head(ByVal csvs As IList(Of String)) As Boolean
-        Dim strWork As String = ""
         Dim strCode As String = ""
-        Dim intI As Integer
 
         ' Both full-width and half-width spaces are removed from the title before the program ID
         ' is appended in parentheses. The entry carries its own CR LF.
@@ -163,7 +161,6 @@ Partial Public Class mFrmH0291MT
         Dim intI As Integer = 0
 
         Dim strCODE As String = ""
-        Dim intCo As Integer = 0
 
         fncCSV_Write_Item = True
 
@@ -326,7 +323,6 @@ Err_Render:
         Dim intZero As Integer
         Dim intByte As Integer
         Dim intNull As Integer
-        Dim intCheck As Integer
 
         strName = gudt項目Data(intXml).strName.Trim
 
@@ -428,7 +424,6 @@ Err_Render:
         Dim bolRet As Boolean = True
         Dim lngCODE As Long
         Dim lngLen As Long
-        Dim strWord As String
 
         If intNumeric = 0 Then
             ' Text length is measured in Shift_JIS bytes, where a full-width character counts as
@@ -1198,7 +1193,6 @@ Err_Render:
     Public Sub subXml_to_項目Data()
 
         Dim strAry() As String
-        Dim intI As Integer         ' カウンター
 
         ''↓↓20091015↓↓
         gudt項目Data(0).intColam = 14
@@ -1651,7 +1645,6 @@ Err_Render:
 
         FncTaxSyori = decSouData
         Dim decTAX As Decimal
-        Dim intTAX As Integer
         ' Tax class 2 returns the source amount unchanged, and so does a tax number not found in
         ' the tax master.
         If intTaxKubn <> 2 Then
@@ -1696,7 +1689,6 @@ Err_Render:
 #End Region
 
     Public Function Fnc実行処理() As Boolean
-        Dim bolRetun As Boolean = True
         Dim intI As Integer
         Dim intCount As Integer
 

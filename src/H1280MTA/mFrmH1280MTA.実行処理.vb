@@ -229,15 +229,11 @@ Partial Public Class mFrmH1280MTA
         Fnc商品MF_Get = True
 
         Dim intI As Integer
-        Dim strHinban As String
         Dim intLine As Integer
         ' gintCSV_File_Co is the row count, and gudtSYOHN is read from index 1 to that count.
         Dim intCSV_COUNT As Integer = gintCSV_File_Co
 
         Dim intJ As Integer
-
-        Dim wk_Syouhin_dtb As New DataTable
-        Dim wk_namst_dtb As New DataTable
 
         ' gintYukouMax counts the CSV rows with no error flag. It sizes every array below to 0
         ' through gintYukouMax - 1, so with no valid rows the arrays are empty and gintMax becomes
