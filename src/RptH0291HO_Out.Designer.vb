@@ -213,9 +213,12 @@ Partial Public Class RptH0291HO_Out
         '
         'RptH0291HO_Out
         '
-        Me.Margin = 0.4!
-        Me.PaperHeight = 8.27!
-        Me.PaperWidth = 11.69!
+        Me.PageSettings.Margins.Bottom = 0.4!
+        Me.PageSettings.Margins.Left = 0.4!
+        Me.PageSettings.Margins.Right = 0.4!
+        Me.PageSettings.Margins.Top = 0.4!
+        Me.PageSettings.PaperHeight = 8.27!
+        Me.PageSettings.PaperWidth = 11.69!
         Me.Sections.Add(Me.PageHeader)
         Me.Sections.Add(Me.Detail)
         Me.Sections.Add(Me.PageFooter)

@@ -18,9 +18,7 @@ Namespace GrapeCity.ActiveReports
 
         Public ReadOnly Property Document As New Document.SectionDocument
         Public ReadOnly Property Sections As New List(Of SectionReportModel.Section)
-        Public Property PaperWidth As Single = 8.27!
-        Public Property PaperHeight As Single = 11.69!
-        Public Property Margin As Single = 0.4!
+        Public ReadOnly Property PageSettings As New PageSettings
         ' 作成中のページ番号 (1 から)
         Public ReadOnly Property PageNumber As Integer
 
@@ -29,7 +27,7 @@ Namespace GrapeCity.ActiveReports
             Dim hdr = Sections.OfType(Of SectionReportModel.PageHeader).FirstOrDefault
             Dim dtl = Sections.OfType(Of SectionReportModel.Detail).FirstOrDefault
             Dim ftr = Sections.OfType(Of SectionReportModel.PageFooter).FirstOrDefault
-            Dim sngBottom As Single = PaperHeight - Margin - If(ftr Is Nothing, 0!, ftr.Height)
+            Dim sngBottom As Single = PageSettings.PaperHeight - PageSettings.Margins.Bottom - If(ftr Is Nothing, 0!, ftr.Height)
             Dim page As Document.Page = Nothing
             Dim sngY As Single
 
@@ -43,7 +41,7 @@ Namespace GrapeCity.ActiveReports
                 If page Is Nothing OrElse sngY + dtl.Height > sngBottom Then
                     subEndPage(page, ftr)
                     page = fncNewPage(hdr)
-                    sngY = Margin + If(hdr Is Nothing, 0!, hdr.Height)
+                    sngY = PageSettings.Margins.Top + If(hdr Is Nothing, 0!, hdr.Height)
                 End If
                 subPlace(page, dtl, sngY)
                 sngY += dtl.Height
@@ -54,11 +52,11 @@ Namespace GrapeCity.ActiveReports
 
         Private Function fncNewPage(hdr As SectionReportModel.Section) As Document.Page
             _PageNumber += 1
-            Dim page As New Document.Page With {.Width = PaperWidth, .Height = PaperHeight}
+            Dim page As New Document.Page With {.Width = PageSettings.PaperWidth, .Height = PageSettings.PaperHeight}
             Document.Pages.Add(page)
             If hdr IsNot Nothing Then
                 hdr.OnFormat()
-                subPlace(page, hdr, Margin)
+                subPlace(page, hdr, PageSettings.Margins.Top)
             End If
             Return page
         End Function
@@ -66,17 +64,31 @@ Namespace GrapeCity.ActiveReports
         Private Sub subEndPage(page As Document.Page, ftr As SectionReportModel.Section)
             If page Is Nothing OrElse ftr Is Nothing Then Return
             ftr.OnFormat()
-            subPlace(page, ftr, PaperHeight - Margin - ftr.Height)
+            subPlace(page, ftr, PageSettings.PaperHeight - PageSettings.Margins.Bottom - ftr.Height)
         End Sub
 
         Private Sub subPlace(page As Document.Page, sec As SectionReportModel.Section, sngTop As Single)
             For Each ctl In sec.Controls
                 If ctl.Text <> "" Then
-                    page.Texts.Add(New Document.PageText With {.Text = ctl.Text, .Left = Margin + ctl.Left, .Top = sngTop + ctl.Top,
+                    page.Texts.Add(New Document.PageText With {.Text = ctl.Text, .Left = PageSettings.Margins.Left + ctl.Left, .Top = sngTop + ctl.Top,
                         .Width = ctl.Width, .Height = ctl.Height, .FontSize = ctl.Font.SizeInPoints, .Bold = ctl.Font.Bold, .Alignment = ctl.Alignment})
                 End If
             Next
         End Sub
+    End Class
+
+    '用紙の大きさと余白 (インチ)
+    Public Class PageSettings
+        Public Property PaperWidth As Single = 8.27!
+        Public Property PaperHeight As Single = 11.69!
+        Public ReadOnly Property Margins As New Margins
+    End Class
+
+    Public Class Margins
+        Public Property Top As Single = 0.4!
+        Public Property Bottom As Single = 0.4!
+        Public Property Left As Single = 0.4!
+        Public Property Right As Single = 0.4!
     End Class
 
     Public Module PrintExtension
