@@ -670,7 +670,7 @@ Module ModH0291HO_Main
     Public gint2LineFlag As Integer
 
     Public gintMax_Colam As Integer
-    Public gintMax_HACYUcolam As Integer
+    Public gintMax_HAIBNcolam As Integer
     Public gintMax_SITZTcolam As Integer
 
     Public gstrCSV_File_Name As String

@@ -1193,7 +1193,7 @@ Public Class mFrmH0291HO
 
         ' A row with fewer fields than the highest mapped column is marked as a layout error and
         ' none of its fields are parsed. Extra fields beyond that column are ignored.
-        If strSyori.Length < gintMax_HACYUcolam Then
+        If strSyori.Length < gintMax_HAIBNcolam Then
             Call FncCSV_Data_Set(intLine, 92, "9")
             Call FncCSV_Data_Set(intLine, 91, FormatErrorMessage(strSyori.Length))
             FncCSV_Data_処理 = False
@@ -1202,7 +1202,7 @@ Public Class mFrmH0291HO
             ' number. Only items 2 to 150 with Flag=1 take part. A failed check is stored on the
             ' row through items 90 and 91, so the remaining columns are still read and messages
             ' build up in mstrErr.
-            For intI = 0 To gintMax_HACYUcolam - 1
+            For intI = 0 To gintMax_HAIBNcolam - 1
                 intJ = 2   'メーカー項目からセット
                 Do Until intJ > 150
                     If gudt項目Data(intJ).intFlag = 1 Then
@@ -1551,7 +1551,7 @@ Public Class mFrmH0291HO
         Call sub各項目定義変換処理(strData, 0)
 
         ' Reset after the タイトル line, so only the item lines below decide the minimum field count.
-        gintMax_HACYUcolam = 0
+        gintMax_HAIBNcolam = 0
         '2キー
         strData = Split(mXml画面定義.Xmlメーカー, ",")
         Call sub各項目定義変換処理(strData, 2)
@@ -1634,8 +1634,8 @@ Public Class mFrmH0291HO
             ' Only mapped items count. The largest Col becomes the minimum field count checked in
             ' FncCSV_Data_処理.
             If .intFlag > 0 Then
-                If .intColam > gintMax_HACYUcolam Then
-                    gintMax_HACYUcolam = .intColam
+                If .intColam > gintMax_HAIBNcolam Then
+                    gintMax_HAIBNcolam = .intColam
                 End If
             End If
         End With

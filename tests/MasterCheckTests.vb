@@ -1,5 +1,5 @@
 ' Master checks of ModH0291HO_Main on the tables that start-up (mFrmH0291HO.SubDataTable_set) fills through
-' the master libraries, and the main form's tax path (FncTAX_Comp) through the department, tax and TAX libraries.
+' the master libraries, and the main form's tax path (FncTAX_Comp) through the department, tax master and tax calculation libraries.
 Public Class MasterCheckTests
     Private Const JAN As Long = 4901234567894
 
